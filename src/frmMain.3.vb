@@ -3,7 +3,12 @@ Imports System.IO.Ports
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    ''' <summary>
+    ''' Sleep blocks the UI thread for the whole delay.
+    ''' </summary>
+    Public Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
     Public Redrawing As Boolean
     Public CaptureFlag As Boolean

@@ -1,11 +1,18 @@
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    'Sleep command to sleep for the amount of milliseconds
-    Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Int32)
-    'Declare the getDiskFreeSpaceEx module as a DLL import to get the free space on a drive
-    Private Declare Function GetDiskFreeSpaceEx Lib "kernel32" Alias "GetDiskFreeSpaceExA" (ByVal lpDirectoryName As String, ByRef lpFreeBytesAvailableToCaller As Long, ByRef lpTotalNumberOfBytes As Long, ByRef lpTotalNumberOfFreeBytes As Long) As Long
-    Public Const WM_SETREDRAW As Int32 = &HB
+    'Get the free space on the drive that holds the path; 0 if it cannot be read
+    Private Function GetDiskFreeSpaceEx(ByVal lpDirectoryName As String, ByRef lpFreeBytesAvailableToCaller As Long, ByRef lpTotalNumberOfBytes As Long, ByRef lpTotalNumberOfFreeBytes As Long) As Long
+        Try
+            Dim Drive As New IO.DriveInfo(IO.Path.GetPathRoot(IO.Path.GetFullPath(lpDirectoryName)))
+            lpFreeBytesAvailableToCaller = Drive.AvailableFreeSpace
+            lpTotalNumberOfBytes = Drive.TotalSize
+            lpTotalNumberOfFreeBytes = Drive.TotalFreeSpace
+            Return 1
+        Catch ex As Exception
+            Return 0
+        End Try
+    End Function
     Public CursX As Integer
     Public CursY As Integer
     Public OldCursorPos As Integer  'used in redrawdisplay for character at screen update

@@ -11,10 +11,6 @@ Partial Public Class frmMain
     ''' This is WM_SETREDRAW. It is used in ColorSbasic to suspend and resume repainting.
     ''' </summary>
     Public Const WM_SETREDRAW As Integer = 11
-    ''' <summary>
-    ''' Sleep blocks the UI thread for the whole delay.
-    ''' </summary>
-    Declare Sub Sleep Lib "kernel32" Alias "Sleep" (ByVal dwMilliseconds As Integer)
     Public Declare Auto Function SendMessage Lib "user32.dll" _
     (ByVal hWnd As IntPtr, ByVal wMsg As Int32, _
      ByVal wParam As IntPtr, ByVal lParam As IntPtr) As IntPtr
@@ -301,6 +297,17 @@ Partial Public Class frmMain
     End Sub
 
 
+    ''' <summary>
+    ''' Fills the function library list with the SBASIC sources in C:\EVNEREX, by file name
+    ''' alone, since Button17 joins the chosen one to "C:\EVNEREX\".
+    ''' </summary>
+    Public Sub LoadSbasicLibrary()
+        ComboBox1.Items.Clear()
+        For Each LibraryFile As IO.FileInfo In New IO.DirectoryInfo("C:\EVNEREX").GetFiles("*.BAS")
+            ComboBox1.Items.Add(LibraryFile.Name)
+        Next
+    End Sub
+
     Private Sub Button17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button17.Click
         Dim TempStr As String
         Dim MerString As String
@@ -412,7 +419,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub CompileUsingSIMHToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        CompileSimhEVNEREX("Send")
+        CompileSIMHN8VEM("Send")
     End Sub
     Public Sub CompileSIMHN8VEM(ByVal Download As String)
         Dim SbasicFileAlt As String

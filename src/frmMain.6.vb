@@ -3,8 +3,6 @@ Imports System.IO
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Public Const WM_SETREDRAW As Integer = &HB
-
     Private b As Boolean
     Private f As String
 
