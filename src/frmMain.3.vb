@@ -724,12 +724,13 @@ Partial Public Class frmMain
         Dim len1 As Integer
         Dim BackSlash As String
 
-        ' This scans backwards to the last backslash and returns whatever follows it, for example
-        ' "PIP.COM" from "C:\X\PIP.COM". The path must contain at least one backslash.
+        ' This scans backwards to the last backslash or slash and returns whatever follows it, for
+        ' example "PIP.COM" from "C:\X\PIP.COM" or "/x/C:/EVNEREX/PIP.COM". The path must contain
+        ' at least one of them.
         len1 = Len(Filenamepath)
         Do
             BackSlash = Mid(Filenamepath, len1, 1)
-            If BackSlash = "\" Then Exit Do
+            If BackSlash = "\" Or BackSlash = "/" Then Exit Do
             len1 -= 1
         Loop
         CPMFilename = Mid(Filenamepath, len1 + 1)

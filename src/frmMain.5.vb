@@ -89,7 +89,7 @@ Partial Public Class frmMain
 
         OpenFileDialog1.ShowDialog() 'opens the OpenFileDialog control
         SbasicFile = OpenFileDialog1.FileName()
-        SbasicFile = Mid(SbasicFile, 10)
+        SbasicFile = IO.Path.GetFileName(SbasicFile)
         SbasicFile = UCase(SbasicFile)
         Label5.Text = SbasicFile
         ' Load failures are ignored. By then SbasicFile and Label5 have already been changed.
@@ -338,7 +338,7 @@ Partial Public Class frmMain
         FilePath = SaveFileDialog1.FileName
         Try
             RichTextBox1.SaveFile(FilePath, RichTextBoxStreamType.PlainText)
-            SbasicFile = Mid(FilePath, 10)
+            SbasicFile = IO.Path.GetFileName(FilePath)
             Label5.Text = SbasicFile
             RichTextBox1.Focus()
         Catch ex As Exception

@@ -479,7 +479,7 @@ Partial Public Class frmMain
         FileOpen(1, "C:\EVNEREX\cpm_cmd", OpenMode.Output)
         PrintLine(1, "F:")
         For Each strpath In OpenFileDialog1.FileNames
-            filenamelistout = Mid(strpath, 10)
+            filenamelistout = IO.Path.GetFileName(strpath)
 
             filenamelistout = "R " & filenamelistout
             PrintLine(1, filenamelistout)

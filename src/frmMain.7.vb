@@ -522,7 +522,7 @@ waitforexithandle:
 
         Try
             RichTextBox4.SaveFile(FileToSave, RichTextBoxStreamType.PlainText)
-            AssemblyFile = Mid(FileToSave, 10)
+            AssemblyFile = IO.Path.GetFileName(FileToSave)
             Label41.Text = AssemblyFile
             RichTextBox4.Focus()
         Catch ex As Exception
@@ -537,7 +537,7 @@ waitforexithandle:
         OpenFileDialog1.FileName = "*.ASM"
         OpenFileDialog1.ShowDialog()
         AssemblyFile = OpenFileDialog1.FileName
-        AssemblyFile = Mid(AssemblyFile, 10)
+        AssemblyFile = IO.Path.GetFileName(AssemblyFile)
         AssemblyFile = UCase(AssemblyFile)
         Label41.Text = AssemblyFile
         Try

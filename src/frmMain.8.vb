@@ -18,7 +18,7 @@ Partial Public Class frmMain
 
         For Each strings In OpenFileDialog1.FileNames
             filePath = strings         'full file name
-            fileName = Mid(filePath, 10)   'just file name - no path
+            fileName = IO.Path.GetFileName(filePath)   'just file name - no path
             fileName = UCase(fileName)     'BDOS is uppercase FILENAME.ABC
             ListBox2.Items.Add(fileName)
         Next
@@ -555,7 +555,7 @@ Partial Public Class frmMain
         OpenFileDialog1.ShowDialog()
 
         BDSCfile = OpenFileDialog1.FileName         'full file name
-        BDSCfile = Mid(BDSCfile, 10)   'just file name - no path
+        BDSCfile = IO.Path.GetFileName(BDSCfile)   'just file name - no path
         BDSCfile = UCase(BDSCfile)
         Label12.Text = BDSCfile
 
@@ -596,7 +596,7 @@ Partial Public Class frmMain
 
         Try
             RichTextBox6.SaveFile(strings, RichTextBoxStreamType.PlainText)
-            BDSCfile = Mid(strings, 10)   'just file name - no path
+            BDSCfile = IO.Path.GetFileName(strings)   'just file name - no path
             Label12.Text = BDSCfile
             RichTextBox6.Focus()
         Catch ex As Exception
