@@ -435,8 +435,8 @@ Partial Public Class frmMain
         ' The padded file replaces the original under the name Romimage.bin. If the delete fails,
         ' OneMeg.bin stays beside the untouched Romimage.bin.
         Try
-            Kill("c:\evnerex\romimage.bin")
-            Rename("c:\evnerex\onemeg.bin", "c:\evnerex\Romimage.bin")
+            Kill("c:\evnerex\Romimage.bin")
+            Rename("c:\evnerex\OneMeg.bin", "c:\evnerex\Romimage.bin")
         Catch ex As Exception
             MsgBox("Unable to delete Romimage.bin - is another process using this file?")
         End Try

@@ -1,0 +1,80 @@
+Public Class TerminalTests
+
+    Private Shared Sub Feed(ByVal Form As frmMain, ByVal Text As String)
+        For Each Character As Char In Text
+            Form.DisplayCharacter(Character.ToString())
+            Form.ScrollWindow(Character.ToString())
+        Next
+        Form.RedrawDisplay()
+    End Sub
+
+    Private Shared Function Row(ByVal Form As frmMain, ByVal Number As Integer) As String
+        Return Form.TextBox3.Text.Substring(Number * 82, 80).TrimEnd()
+    End Function
+
+    <Fact>
+    Public Sub BoardOutputIsDrawnAndMirroredInTheScrollTab()
+        Using Form = NewForm()
+            Form.StartScreen()
+            Feed(Form, "A>DIR" & vbCr & vbLf & "PIP     COM")
+            Assert.Equal("A>DIR", Row(Form, 0))
+            Assert.Equal("PIP     COM", Row(Form, 1))
+            Assert.Equal(82 + 11, Form.TextBox3.SelectionStart)
+            Assert.Equal("A>DIR" & vbLf & "PIP     COM", Form.RichTextBox3.Text.Replace(vbCr, vbLf))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ScreenCodesMoveTheCursorAndClear()
+        Dim Esc As String = Chr(27)
+        Using Form = NewForm()
+            Form.StartScreen()
+            Feed(Form, "HELLO" & Chr(8) & "P")
+            Assert.Equal("HELLP", Row(Form, 0))
+            Feed(Form, Esc & "[5;10HX" & Esc & "=%(Y")
+            Assert.Equal(New String(" "c, 9) & "X", Row(Form, 4))
+            Assert.Equal(New String(" "c, 8) & "Y", Row(Form, 5))
+            Feed(Form, Esc & "[HAB" & Chr(1) & Chr(200))
+            Assert.Equal("AB^A{200}", Row(Form, 0))
+            Feed(Form, Esc & "[H" & Esc & "[K")
+            Assert.Equal("", Row(Form, 0))
+            Feed(Form, Esc & "[5;1H" & Esc & "[J")
+            Assert.Equal("", Row(Form, 4))
+            Assert.Equal("", Row(Form, 5))
+            Feed(Form, Esc & "[1;1HTOP" & Esc & "[2J")
+            Assert.Equal("", Row(Form, 0))
+            Assert.Equal(0, Form.CursX)
+            Assert.Equal(0, Form.CursY)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LineFeedOnTheLastRowScrollsUp()
+        Using Form = NewForm()
+            Form.StartScreen()
+            Feed(Form, "FIRST" & vbCr & vbLf & "SECOND")
+            For Line As Integer = 1 To 40
+                Feed(Form, vbCr & vbLf)
+            Next
+            Assert.Equal("SECOND", Row(Form, 0))
+            Assert.Equal(40, Form.CursY)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ColourButtonsRecolourTheTerminal()
+        Using Form = NewForm()
+            Form.RadioButton9.Checked = True
+            Assert.Equal(Color.LightGreen, Form.TextBox3.ForeColor)
+            Assert.Equal(Color.Black, Form.TextBox3.BackColor)
+            Assert.True(Form.TextBox3.Font.Bold)
+            Form.RadioButton8.Checked = True
+            Assert.Equal(Color.White, Form.TextBox3.ForeColor)
+            Assert.Equal(Color.DarkBlue, Form.TextBox3.BackColor)
+            Form.RadioButton7.Checked = True
+            Assert.Equal(Color.Black, Form.TextBox3.ForeColor)
+            Assert.Equal(Color.White, Form.TextBox3.BackColor)
+        End Using
+    End Sub
+
+End Class
