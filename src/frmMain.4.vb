@@ -388,7 +388,10 @@ Partial Public Class frmMain
         StringToPacket("P" + Chr(13) + Chr(10))
     End Sub
     Private Function PathInBaseFolder(ByVal FileName As String) As Boolean
-        Dim BaseDir As String = IO.Path.GetFullPath("C:\EVNEREX\")
+        ' A backslash separates folders on every system here, and a drive letter roots a name.
+        FileName = FileName.Replace("\"c, IO.Path.DirectorySeparatorChar)
+        If FileName Like "?:*" Then Return False
+        Dim BaseDir As String = IO.Path.GetFullPath("C:\EVNEREX\".Replace("\"c, IO.Path.DirectorySeparatorChar))
         Dim FullName As String = IO.Path.GetFullPath(IO.Path.Combine(BaseDir, FileName))
         ' The full path must lie strictly under C:\EVNEREX. "..\x", a rooted name and the folder
         ' itself all return False.
@@ -441,7 +444,9 @@ Partial Public Class frmMain
         chr10 = e.KeyChar.ToString
         ' OutPacket must hold at least one byte, since only element 0 is sent.
         OutPacket(0) = Asc(chr10)
-        If SerialPortFound = True Then
+        If TypematicSlow = True Then
+            StoreKeyPress(chr10)
+        ElseIf SerialPortFound = True Then
             SerialPort.Write(OutPacket, 0, 1)
         End If
     End Sub
