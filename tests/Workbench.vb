@@ -6,15 +6,18 @@
 
 Public Module Workbench
 
-    ''' <summary>The folder the program knows as C:\EVNEREX.</summary>
+    ''' <summary>The run folder, and in it the folder the program knows as C:\EVNEREX.</summary>
+    Public ReadOnly Root As String
     Public ReadOnly Folder As String
+    ''' <summary>The repository, where the stand-ins are built.</summary>
+    Public ReadOnly Repository As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
     ''' <summary>The texts of the dialogs that were answered, newest last.</summary>
     Public ReadOnly Shown As New List(Of String)
     Private ReadOnly Answers As New Queue(Of String)
     Private AnswerTimer As Timer
 
     Sub New()
-        Dim Root As String = IO.Path.Combine(IO.Path.GetTempPath(), "evnerex-tests-" & Process.GetCurrentProcess().Id)
+        Root = IO.Path.Combine(IO.Path.GetTempPath(), "evnerex-tests-" & Process.GetCurrentProcess().Id)
         Folder = IO.Path.Combine(Root, "C:", "EVNEREX")
         IO.Directory.CreateDirectory(Folder)
         Link("C:", IO.Path.Combine(Root, "c:"))
@@ -49,6 +52,41 @@ Public Module Workbench
         Answer()
         Return New frmMain
     End Function
+
+    ''' <summary>The form after its Load, as the program starts it: settings read, port opened.</summary>
+    Public Function StartForm() As frmMain
+        Dim Form As frmMain = NewForm()
+        Form.Show()
+        Return Form
+    End Function
+
+    Public Function Port(ByVal Form As frmMain) As IO.Ports.SerialPort
+        Return CType(GetType(frmMain).GetProperty("SerialPort", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Form), IO.Ports.SerialPort)
+    End Function
+
+    ''' <summary>Lets the form's timer and events run until Done or the seconds have passed.</summary>
+    Public Function Pump(ByVal Done As Func(Of Boolean), Optional ByVal Seconds As Double = 10) As Boolean
+        Dim Deadline As Date = Date.Now.AddSeconds(Seconds)
+        Do Until Done()
+            If Date.Now > Deadline Then Return False
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Return True
+    End Function
+
+    ''' <summary>The terminal as text.</summary>
+    Public Function Screen(ByVal Form As frmMain) As String
+        Form.RedrawDisplay()
+        Return Form.TextBox3.Text
+    End Function
+
+    ''' <summary>Keys typed in the terminal, through its KeyPress handler.</summary>
+    Public Sub Type(ByVal Form As frmMain, ByVal Keys As String)
+        For Each Key As Char In Keys
+            GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(Form.TextBox3, New Object() {New KeyPressEventArgs(Key)})
+        Next
+    End Sub
 
     ''' <summary>Runs the control's Click event, so its Handles clause runs as on a real click.</summary>
     Public Sub Click(ByVal Item As Object)

@@ -18,7 +18,7 @@ Module Board
                                          Do
                                              Using Client As TcpClient = Listener.AcceptTcpClient()
                                                  Dim Console As New CpmConsole(Client.GetStream())
-                                                 Console.Run()
+                                                 Console.Run(False)
                                              End Using
                                          Loop
                                      End Sub)
@@ -29,7 +29,7 @@ Module Board
             ' The PC end may close and open the line again; the console starts afresh each time.
             Using Line As New FileStream(Args(0), FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1)
                 Dim Console As New CpmConsole(Line)
-                Console.Run()
+                Console.Run(True)
             End Using
             Thread.Sleep(200)
         Loop
@@ -89,9 +89,11 @@ Public Class CpmConsole
         Link.Flush()
     End Sub
 
-    Public Sub Run()
+    ''' <summary>Answers the line until it closes; on a TCP connection, as through a device
+    ''' server, nothing is said before the first command.</summary>
+    Public Sub Run(ByVal Greeting As Boolean)
         Dim Typed As New StringBuilder
-        Send(vbCrLf & Drive & ">")
+        If Greeting Then Send(vbCrLf & Drive & ">")
         Do
             Dim Value As Integer = Take(Timeout.Infinite)
             Select Case Value
