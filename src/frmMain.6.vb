@@ -521,7 +521,7 @@ Partial Public Class frmMain
         FileClose(1)
 
         appInfo.StartInfo.FileName = "OneMeg.BAT"
-        appInfo.StartInfo.WorkingDirectory = "C:\evnerex\"
+        appInfo.StartInfo.WorkingDirectory = "C:\evnerex"
 
         appInfo.Start()
 

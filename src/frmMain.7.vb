@@ -39,7 +39,7 @@ Partial Public Class frmMain
         FileClose(1)
 
         prc1.StartInfo.FileName = "OneMeg.BAT"
-        prc1.StartInfo.WorkingDirectory = "C:\evnerex\"
+        prc1.StartInfo.WorkingDirectory = "C:\evnerex"
         prc1.Start()
     End Sub
 

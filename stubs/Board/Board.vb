@@ -93,13 +93,16 @@ Public Class CpmConsole
     ''' server, nothing is said before the first command.</summary>
     Public Sub Run(ByVal Greeting As Boolean)
         Dim Typed As New StringBuilder
+        Dim Previous As Integer
         If Greeting Then Send(vbCrLf & Drive & ">")
         Do
             Dim Value As Integer = Take(Timeout.Infinite)
             Select Case Value
                 Case -2
                     Return
-                Case 13
+                Case 13, 10
+                    ' CR or LF ends a line; the LF of a CR LF is part of the same end.
+                    If Value = 10 AndAlso Previous = 13 Then Continue Do
                     If Echo Then Send(vbCrLf)
                     If Command(Typed.ToString().Trim()) Then Send(vbCrLf & Drive & ">")
                     Typed.Clear()
@@ -112,6 +115,7 @@ Public Class CpmConsole
                     Typed.Append(ChrW(Value))
                     If Echo Then Send(New Byte() {CByte(Value)})
             End Select
+            Previous = Value
         Loop
     End Sub
 
