@@ -51,12 +51,6 @@ Public Class EmulatorTests
         End Using
     End Sub
 
-    Private Shared Function Started(ByVal Line As SerialLine) As frmMain
-        Dim Form = StartForm()
-        Pump(Function() Screen(Form).Contains("A>"))
-        Return Form
-    End Function
-
     <Fact>
     Public Sub CompileSimhWritesItsFilesAndStartsTheEmulator()
         Using Form = NewForm()
@@ -74,7 +68,7 @@ Public Class EmulatorTests
     <Fact>
     Public Sub CompileSimhToEvnerexCopiesSendsAndRuns()
         Using Line As New SerialLine(True)
-            Dim Form = Started(Line)
+            Dim Form = StartAtPrompt()
             Form.SbasicFile = "TOBOARD.BAS"
             Form.RichTextBox1.Text = "print 2"
             Click(Form.Button2)
@@ -89,7 +83,7 @@ Public Class EmulatorTests
     <Fact>
     Public Sub RebootCompileSimhRadioSwitchesToEchoOnAndSends()
         Using Line As New SerialLine(True)
-            Dim Form = Started(Line)
+            Dim Form = StartAtPrompt()
             Form.SbasicFile = "RADIO.BAS"
             Form.RichTextBox1.Text = "print 3"
             Click(Form.Button23)
@@ -121,7 +115,7 @@ Public Class EmulatorTests
     <Fact>
     Public Sub BdsCCompileSimhAndDownload()
         Using Line As New SerialLine(True)
-            Dim Form = Started(Line)
+            Dim Form = StartAtPrompt()
             Form.BDSCfile = "HELLOC.C"
             Form.RichTextBox6.Text = "main(){}"
             Click(Form.Button40)
@@ -194,7 +188,7 @@ Public Class EmulatorTests
     <Fact>
     Public Sub AssemblyCompileSendsAndRunsTheCom()
         Using Line As New SerialLine(True)
-            Dim Form = Started(Line)
+            Dim Form = StartAtPrompt()
             Form.AssemblyFile = "RUNME.ASM"
             Form.RichTextBox4.Text = vbTab & ".Z80" & vbCrLf & vbTab & "org 100H" & vbCrLf & "main:" & vbTab & "ld a,1" & vbCrLf & vbTab & "ret" & vbCrLf & vbTab & "end" & vbCrLf
             Click(Form.Button32)
@@ -208,7 +202,7 @@ Public Class EmulatorTests
     Public Sub AssemblyErrorsRunErrorBatAndSendNothing()
         IO.File.Delete(InFolder("ERROR.BAT"))
         Using Line As New SerialLine(True)
-            Dim Form = Started(Line)
+            Dim Form = StartAtPrompt()
             Form.AssemblyFile = "BROKEN.ASM"
             Form.RichTextBox4.Text = vbTab & "ld a," & vbCrLf
             Dim Shown As String = Console(Sub() Click(Form.Button32), "Press any key")

@@ -1,18 +1,12 @@
 Public Class PDriveTests
 
-    Private Shared Function Started(ByVal Line As SerialLine) As frmMain
-        Dim Form = StartForm()
-        Pump(Function() Screen(Form).Contains("A>"))
-        Return Form
-    End Function
-
     <Fact>
     Public Sub DirListsFourNamesALineForTheBoard()
         For Each Name As String In {"A1.PRN", "B2.PRN", "C3.PRN", "D4.PRN", "LONGNAME.PRN"}
             WriteFile(Name, "x")
         Next
         Using Line As New SerialLine(True)
-            Dim Form = Started(Line)
+            Dim Form = StartAtPrompt()
             Type(Form, "{DIR *.PRN}" & vbCr)
             Assert.True(Pump(Function() IO.File.Exists(Line.BoardFile("TOEVNEREX.TXT")), 20))
             Dim Lines() As String = IO.File.ReadAllText(Line.BoardFile("TOEVNEREX.TXT")).TrimEnd(Chr(26)).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
@@ -32,7 +26,7 @@ Public Class PDriveTests
         WriteFile("GONE.PRN", "x")
         IO.File.WriteAllText(IO.Path.Combine(Root, "C:", "OUTSIDE.TXT"), "keep")
         Using Line As New SerialLine(True)
-            Dim Form = Started(Line)
+            Dim Form = StartAtPrompt()
             Type(Form, "{PIP A:=P:TOBOARD.TXT}" & vbCr)
             Assert.True(Pump(Function() IO.File.Exists(Line.BoardFile("TOBOARD.TXT")), 20))
             Assert.Equal("to the board", IO.File.ReadAllText(Line.BoardFile("TOBOARD.TXT")).TrimEnd(Chr(26)))
@@ -53,7 +47,7 @@ Public Class PDriveTests
     <Fact>
     Public Sub StatSendsTheFreeSpaceLine()
         Using Line As New SerialLine(True)
-            Dim Form = Started(Line)
+            Dim Form = StartAtPrompt()
             Type(Form, "{STAT}" & vbCr)
             Assert.True(Pump(Function() IO.File.Exists(Line.BoardFile("TOEVNEREX.TXT")), 20))
             Dim Text As String = IO.File.ReadAllText(Line.BoardFile("TOEVNEREX.TXT")).TrimEnd(Chr(26)).TrimEnd()

@@ -1,11 +1,5 @@
 Public Class SerialTests
 
-    Private Shared Function Started(ByVal Line As SerialLine) As frmMain
-        Dim Form = StartForm()
-        Pump(Function() Screen(Form).Contains("A>"))
-        Return Form
-    End Function
-
     <Fact>
     Public Sub StartOpensThePortAndTheBoardPrompts()
         Using Line As New SerialLine(True)
@@ -28,7 +22,7 @@ Public Class SerialTests
     <Fact>
     Public Sub KeysGoToTheBoardAndSlowTypematicHoldsThemUntilCr()
         Using Line As New SerialLine(True)
-            Dim Form = Started(Line)
+            Dim Form = StartAtPrompt()
             Type(Form, "DIR" & vbCr)
             Assert.True(Pump(Function() Screen(Form).Contains("NO FILE")))
             Click(Form.SlowTypematicToolStripMenuItem)
@@ -43,7 +37,7 @@ Public Class SerialTests
     Public Sub FilesGoToTheBoardAndComeBack()
         IO.File.WriteAllBytes(InFolder("HELLO.COM"), Enumerable.Range(0, 300).Select(Function(I) CByte(I Mod 256)).ToArray())
         Using Line As New SerialLine(True)
-            Dim Form = Started(Line)
+            Dim Form = StartAtPrompt()
             Answer(InFolder("HELLO.COM"))
             Click(Form.ComPortToolStripMenuItem)
             Dim Sent() As Byte = IO.File.ReadAllBytes(Line.BoardFile("HELLO.COM"))
@@ -64,7 +58,7 @@ Public Class SerialTests
         WriteFile("DDT.COM", "ddt")
         WriteFile("DDTZ.COM", "ddtz")
         Using Line As New SerialLine(True)
-            Dim Form = Started(Line)
+            Dim Form = StartAtPrompt()
             Click(Form.DDTAndDDTZToolStripMenuItem)
             Assert.Equal("ddt", IO.File.ReadAllText(Line.BoardFile("DDT.COM")).TrimEnd(Chr(26)))
             Assert.Equal("ddtz", IO.File.ReadAllText(Line.BoardFile("DDTZ.COM")).TrimEnd(Chr(26)))
@@ -76,7 +70,7 @@ Public Class SerialTests
         WriteFile("PROP.BIN", "propeller")
         WriteFile("ZICOG.COM", "zicog")
         Using Line As New SerialLine(True)
-            Dim Form = Started(Line)
+            Dim Form = StartAtPrompt()
             Answer(InFolder("PROP.BIN"))
             Click(Form.PropellerXmodemToolStripMenuItem)
             Assert.Equal("propeller", IO.File.ReadAllText(Line.BoardFile("PROP.BIN")).TrimEnd(Chr(26)))
@@ -90,7 +84,7 @@ Public Class SerialTests
     Public Sub CaptureWritesBoardOutputToTheFile()
         IO.File.Delete(InFolder("capture.txt"))
         Using Line As New SerialLine(True)
-            Dim Form = Started(Line)
+            Dim Form = StartAtPrompt()
             Click(Form.OnToolStripMenuItem)
             Assert.Contains("File captured in c:\evnerex\capture.txt (rename as .bin to view hidden characters)", Shown)
             Type(Form, "DIR" & vbCr)
@@ -120,7 +114,7 @@ Public Class SerialTests
     <Fact>
     Public Sub RadioMenuSwitchesEchoBaudAndTypematic()
         Using Line As New SerialLine(True)
-            Dim Form = Started(Line)
+            Dim Form = StartAtPrompt()
             Click(Form.Radio1200AndONToolStripMenuItem)
             Assert.Equal(1200, Port(Form).BaudRate)
             Assert.False(Form.EchoOn)
@@ -141,7 +135,7 @@ Public Class SerialTests
     <Fact>
     Public Sub CompileEvnerexSendsTheSourceAndRunsSbasic()
         Using Line As New SerialLine(True)
-            Dim Form = Started(Line)
+            Dim Form = StartAtPrompt()
             Form.SbasicFile = "HELLO.BAS"
             Form.RichTextBox1.Text = "print ""hi"""
             Click(Form.Button3)
@@ -153,7 +147,7 @@ Public Class SerialTests
     <Fact>
     Public Sub LantronixTelnetTestAndOneByte()
         Using Line As New SerialLine(True)
-            Dim Form = Started(Line)
+            Dim Form = StartAtPrompt()
             Click(Form.Button26)
             Assert.Contains("dir", Shown)
             Form.TextBox15.Text = "65"

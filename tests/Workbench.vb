@@ -60,6 +60,13 @@ Public Module Workbench
         Return Form
     End Function
 
+    ''' <summary>The started form once the board's prompt is on its screen.</summary>
+    Public Function StartAtPrompt() As frmMain
+        Dim Form As frmMain = StartForm()
+        Pump(Function() Screen(Form).Contains("A>"))
+        Return Form
+    End Function
+
     Public Function Port(ByVal Form As frmMain) As IO.Ports.SerialPort
         Return CType(GetType(frmMain).GetProperty("SerialPort", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(Form), IO.Ports.SerialPort)
     End Function

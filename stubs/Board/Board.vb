@@ -104,7 +104,14 @@ Public Class CpmConsole
                     ' CR or LF ends a line; the LF of a CR LF is part of the same end.
                     If Value = 10 AndAlso Previous = 13 Then Continue Do
                     If Echo Then Send(vbCrLf)
-                    If Command(Typed.ToString().Trim()) Then Send(vbCrLf & Drive & ">")
+                    Dim Prompt As Boolean = True
+                    Try
+                        Prompt = Command(Typed.ToString().Trim())
+                    Catch ex As IOException
+                        ' A missing source, or a name taken, as CP/M reports them.
+                        Send(If(TypeOf ex Is FileNotFoundException OrElse TypeOf ex Is DirectoryNotFoundException, "NO FILE", "FILE EXISTS"))
+                    End Try
+                    If Prompt Then Send(vbCrLf & Drive & ">")
                     Typed.Clear()
                 Case 8, 127
                     If Typed.Length > 0 Then
