@@ -73,7 +73,7 @@ Public Class EmulatorTests
             Form.RichTextBox1.Text = "print 2"
             Click(Form.Button2)
             Assert.Equal("print 2", ReadFile("TOBOARD.COM").Trim())
-            Assert.Equal("print 2", IO.File.ReadAllText(Line.BoardFile("TOBOARD.COM")).TrimEnd(Chr(26)).Trim())
+            Assert.Equal("print 2", Line.BoardText("TOBOARD.COM").Trim())
             Assert.Contains("TOBOARD.COM written", Form.TextBox1.Text)
             Assert.False(IO.File.Exists(IO.Path.Combine(Simh, "TOBOARD.COM")))
             Assert.True(Pump(Function() Screen(Form).Contains("TOBOARD?")))
@@ -89,7 +89,7 @@ Public Class EmulatorTests
             Click(Form.Button23)
             Assert.Equal(38400, Port(Form).BaudRate)
             Assert.True(Form.EchoOn)
-            Assert.Equal("print 3", IO.File.ReadAllText(Line.BoardFile("RADIO.COM")).TrimEnd(Chr(26)).Trim())
+            Assert.Equal("print 3", Line.BoardText("RADIO.COM").Trim())
             Assert.True(Pump(Function() Screen(Form).Contains("RADIO?")))
         End Using
     End Sub
@@ -120,7 +120,7 @@ Public Class EmulatorTests
             Form.RichTextBox6.Text = "main(){}"
             Click(Form.Button40)
             Assert.Equal("main(){}", ReadFile("HELLOC.COM").Trim())
-            Assert.Equal("main(){}", IO.File.ReadAllText(Line.BoardFile("HELLOC.COM")).TrimEnd(Chr(26)).Trim())
+            Assert.Equal("main(){}", Line.BoardText("HELLOC.COM").Trim())
             Assert.Contains("HELLOC.COM written", Form.TextBox1.Text)
             Assert.True(Pump(Function() Screen(Form).Contains("HELLOC?")))
         End Using

@@ -9,7 +9,7 @@ Public Class PDriveTests
             Dim Form = StartAtPrompt()
             Type(Form, "{DIR *.PRN}" & vbCr)
             Assert.True(Pump(Function() IO.File.Exists(Line.BoardFile("TOEVNEREX.TXT")), 20))
-            Dim Lines() As String = IO.File.ReadAllText(Line.BoardFile("TOEVNEREX.TXT")).TrimEnd(Chr(26)).Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
+            Dim Lines() As String = Line.BoardText("TOEVNEREX.TXT").Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries)
             Assert.Equal(2, Lines.Length)
             Assert.Equal(4, Lines(0).Split({" : "}, StringSplitOptions.None).Length)
             Assert.StartsWith("P: ", Lines(1))
@@ -29,7 +29,7 @@ Public Class PDriveTests
             Dim Form = StartAtPrompt()
             Type(Form, "{PIP A:=P:TOBOARD.TXT}" & vbCr)
             Assert.True(Pump(Function() IO.File.Exists(Line.BoardFile("TOBOARD.TXT")), 20))
-            Assert.Equal("to the board", IO.File.ReadAllText(Line.BoardFile("TOBOARD.TXT")).TrimEnd(Chr(26)))
+            Assert.Equal("to the board", Line.BoardText("TOBOARD.TXT"))
 
             Pump(Function() Screen(Form).Contains("P?"))
             IO.File.WriteAllText(Line.BoardFile("FROMBRD.TXT"), "from the board")
@@ -50,7 +50,7 @@ Public Class PDriveTests
             Dim Form = StartAtPrompt()
             Type(Form, "{STAT}" & vbCr)
             Assert.True(Pump(Function() IO.File.Exists(Line.BoardFile("TOEVNEREX.TXT")), 20))
-            Dim Text As String = IO.File.ReadAllText(Line.BoardFile("TOEVNEREX.TXT")).TrimEnd(Chr(26)).TrimEnd()
+            Dim Text As String = Line.BoardText("TOEVNEREX.TXT").TrimEnd()
             Assert.Matches("^P: R/W  Space: [1-9][0-9]*MB$", Text)
             Assert.True(Pump(Function() Screen(Form).Contains("STAT?")))
         End Using

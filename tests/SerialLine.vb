@@ -45,6 +45,12 @@ Public Class SerialLine
         Return IO.Path.Combine(Drives, Drive, Name)
     End Function
 
+    ''' <summary>The text of a file on the board's drive A:, without the Ctrl-Z padding of its
+    ''' last XMODEM block.</summary>
+    Public Function BoardText(ByVal Name As String) As String
+        Return IO.File.ReadAllText(BoardFile(Name)).TrimEnd(Chr(26))
+    End Function
+
     ''' <summary>The next byte the PC sent, or -1 after the milliseconds pass.</summary>
     Public Function Take(Optional ByVal Milliseconds As Integer = 5000) As Integer
         Dim Value As Integer

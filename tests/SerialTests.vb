@@ -60,8 +60,8 @@ Public Class SerialTests
         Using Line As New SerialLine(True)
             Dim Form = StartAtPrompt()
             Click(Form.DDTAndDDTZToolStripMenuItem)
-            Assert.Equal("ddt", IO.File.ReadAllText(Line.BoardFile("DDT.COM")).TrimEnd(Chr(26)))
-            Assert.Equal("ddtz", IO.File.ReadAllText(Line.BoardFile("DDTZ.COM")).TrimEnd(Chr(26)))
+            Assert.Equal("ddt", Line.BoardText("DDT.COM"))
+            Assert.Equal("ddtz", Line.BoardText("DDTZ.COM"))
         End Using
     End Sub
 
@@ -73,10 +73,10 @@ Public Class SerialTests
             Dim Form = StartAtPrompt()
             Answer(InFolder("PROP.BIN"))
             Click(Form.PropellerXmodemToolStripMenuItem)
-            Assert.Equal("propeller", IO.File.ReadAllText(Line.BoardFile("PROP.BIN")).TrimEnd(Chr(26)))
+            Assert.Equal("propeller", Line.BoardText("PROP.BIN"))
             Answer(InFolder("ZICOG.COM"))
             Click(Form.PCToZicogToolStripMenuItem)
-            Assert.Equal("zicog", IO.File.ReadAllText(Line.BoardFile("ZICOG.COM")).TrimEnd(Chr(26)))
+            Assert.Equal("zicog", Line.BoardText("ZICOG.COM"))
         End Using
     End Sub
 
@@ -139,7 +139,7 @@ Public Class SerialTests
             Form.SbasicFile = "HELLO.BAS"
             Form.RichTextBox1.Text = "print ""hi"""
             Click(Form.Button3)
-            Assert.Equal("print ""hi""", IO.File.ReadAllText(Line.BoardFile("HELLO.BAS")).TrimEnd(Chr(26)).Trim())
+            Assert.Equal("print ""hi""", Line.BoardText("HELLO.BAS").Trim())
             Assert.True(Pump(Function() Screen(Form).Contains("SBASIC HELLO?")))
         End Using
     End Sub
