@@ -446,7 +446,6 @@ Partial Public Class frmMain
             End If
             Application.DoEvents()
         Catch ex As Exception
-            Me.Close()
             Label1.Text = FName + " not found"
             If TimerRestart = TimerRestart Then
                 Timer1.Enabled = True

@@ -414,7 +414,6 @@ Partial Public Class frmMain
             If TimerRestart = True Then Timer1.Enabled = True
             Application.DoEvents()
         Catch ex As Exception
-            Me.Close()
             Label1.Text = FullFName & " not found"
             If TimerRestart = True Then Timer1.Enabled = True
             Application.DoEvents()

@@ -190,7 +190,6 @@ Partial Public Class frmMain
             If TimerRestart = True Then Timer1.Enabled = True
             Application.DoEvents()
         Catch see As Exception
-            Me.Close()
             Label1.Text = ProgName & " not found"
             If TimerRestart = True Then Timer1.Enabled = True
             Application.DoEvents()

@@ -54,14 +54,18 @@ Public Class SerialTests
     End Sub
 
     <Fact>
-    Public Sub InstallBundleSendsItsFiles()
+    Public Sub InstallBundleSendsItsFilesAndGoesOnPastAMissingOne()
         WriteFile("DDT.COM", "ddt")
-        WriteFile("DDTZ.COM", "ddtz")
+        IO.File.Delete(InFolder("DDTZ.COM"))
+        WriteFile("WS.COM", "wordstar")
         Using Line As New SerialLine(True)
             Dim Form = StartAtPrompt()
             Click(Form.DDTAndDDTZToolStripMenuItem)
             Assert.Equal("ddt", Line.BoardText("DDT.COM"))
-            Assert.Equal("ddtz", Line.BoardText("DDTZ.COM"))
+            Assert.Equal("C:\EVNEREX\DDTZ.COM not found", Form.Label1.Text)
+            Assert.True(Form.Visible)
+            Click(Form.WordstarToolStripMenuItem)
+            Assert.Equal("wordstar", Line.BoardText("WS.COM"))
         End Using
     End Sub
 
@@ -77,6 +81,9 @@ Public Class SerialTests
             Answer(InFolder("ZICOG.COM"))
             Click(Form.PCToZicogToolStripMenuItem)
             Assert.Equal("zicog", Line.BoardText("ZICOG.COM"))
+            Form.XModemZSend(InFolder("NOSUCH.COM"), True)
+            Assert.Equal(InFolder("NOSUCH.COM") & " not found", Form.Label1.Text)
+            Assert.True(Form.Visible)
         End Using
     End Sub
 
