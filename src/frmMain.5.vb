@@ -315,7 +315,8 @@ Partial Public Class frmMain
         TempStr = RichTextBox1.Text
         CharCount = RichTextBox1.SelectionStart
         MerString = "C:\EVNEREX\" & ComboBox1.Text
-        RichTextBox2.LoadFile(MerString, RichTextBoxStreamType.PlainText)
+        ' The file is read as it stands on disk: LoadFile under Mono drops its last line end.
+        RichTextBox2.Text = IO.File.ReadAllText(MerString)
         ' The merge file goes in at the caret. With caret 5 in "ABCDEFG", the result is
         ' "ABCDE" & merge & "FG".
         TempStr = Strings.Left(TempStr, CharCount) & RichTextBox2.Text & Mid(TempStr, CharCount + 1)
@@ -375,6 +376,9 @@ Partial Public Class frmMain
         End If
         RichTextBox1.Clear()
         RichTextBox1.LoadFile("C:\EVNEREX\SBEntire.txt", RichTextBoxStreamType.PlainText)
+        ' The help names no file, as before New, so that no later save writes it over the program.
+        SbasicFile = ""
+        Label5.Text = "Filename"
         TabControl1.SelectedIndex = 1
         RichTextBox1.Focus()
     End Sub
@@ -522,6 +526,9 @@ Partial Public Class frmMain
         End If
         RichTextBox1.Clear()
         RichTextBox1.LoadFile("C:\EVNEREX\SBSIMH.txt", RichTextBoxStreamType.PlainText)
+        ' The help names no file, as before New, so that no later save writes it over the program.
+        SbasicFile = ""
+        Label5.Text = "Filename"
         RichTextBox1.Focus()
     End Sub
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click

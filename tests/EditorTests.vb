@@ -56,16 +56,16 @@ Public Class EditorTests
 
     <Fact>
     Public Sub LibraryIsListedAtStartAndMergedAtTheCursor()
-        WriteFile("SQUARE.BAS", "procedure square")
+        WriteFile("SQUARE.BAS", "procedure square" & vbCrLf & "end" & vbCrLf)
         WriteFile("Settings.INI", "NOPORT" & vbCrLf & "38400" & vbCrLf)
         Using Form = NewForm()
             Form.Show()
             Assert.Contains("SQUARE.BAS", Form.ComboBox1.Items.Cast(Of String))
-            Form.RichTextBox1.Text = "ABCDEFG"
-            Form.RichTextBox1.SelectionStart = 5
+            Form.RichTextBox1.Text = "ABCDE" & vbLf & "rem MAIN"
+            Form.RichTextBox1.SelectionStart = 6
             Form.ComboBox1.Text = "SQUARE.BAS"
             Click(Form.Button17)
-            Assert.Equal("ABCDEprocedure squareFG", Form.RichTextBox1.Text)
+            Assert.Equal({"ABCDE", "procedure square", "end", "rem MAIN"}, Form.RichTextBox1.Lines)
         End Using
     End Sub
 
@@ -74,12 +74,16 @@ Public Class EditorTests
         WriteFile("SBEntire.txt", "SBASIC reference")
         WriteFile("SBSIMH.txt", "SIMH compiler notes")
         Using Form = NewForm()
+            Form.SbasicFile = "PROG.BAS"
+            Form.RichTextBox1.Text = "print 1"
             Click(Form.Button16)
             Assert.Equal("SBASIC reference", Form.RichTextBox1.Text)
             Assert.False(Form.ColorOn)
+            Assert.Equal("Filename", Form.Label5.Text)
             Click(Form.Button15)
             Assert.Equal("SIMH compiler notes", Form.RichTextBox1.Text)
         End Using
+        Assert.Equal("print 1", ReadFile("PROG.BAS").TrimEnd())
     End Sub
 
     <Fact>
