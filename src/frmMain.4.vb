@@ -427,6 +427,8 @@ Partial Public Class frmMain
             Outstring = Outstring + vbCrLf
         Next Y
         'Because unmodified textbox in winforms runs S-L-O-W we put straight into variable and update all at once
+        ' A selection left in place (as when copying) would outlive the text it covered.
+        TextBox3.SelectionLength = 0
         TextBox3.Text = Outstring
         ' Each row is 80 cells plus vbCrLf, so a row takes 82 characters of text. Row 2, column 5
         ' lands at 2*82+5 = 169.

@@ -62,6 +62,33 @@ Public Class TerminalTests
     End Sub
 
     <Fact>
+    Public Sub BoardOutputWithTextSelectedInAScrolledTerminal()
+        Using Line As New SerialLine(False)
+            Dim Form = StartForm()
+            Pump(Function() Not Form.Startup)
+            For Number As Integer = 1 To 45
+                Line.Send(Text.Encoding.ASCII.GetBytes("LINE" & Number & vbCrLf))
+            Next
+            Assert.True(Pump(Function() Screen(Form).Contains("LINE45")))
+            Form.TextBox3.SelectAll()
+            Line.Send(Text.Encoding.ASCII.GetBytes("MORE"))
+            Assert.True(Pump(Function() Form.TextBox3.Text.Contains("MORE")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TypedLinesAreEchoedOnce()
+        Using Line As New SerialLine(True)
+            Dim Form = StartAtPrompt()
+            For Each Word As String In {"ONE", "THREE", "DIRECT", "ERASE", "ZEBRA", "QUARTZ", "HOLLOW", "PIPELINE"}
+                Type(Form, Word & vbCr)
+                Assert.True(Pump(Function() Screen(Form).Contains(Word & "?")))
+                Assert.Contains("A>" & Word & vbLf & Word & "?", Form.RichTextBox3.Text.Replace(vbCr, vbLf))
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ColourButtonsRecolourTheTerminal()
         Using Form = NewForm()
             Form.RadioButton9.Checked = True

@@ -17,7 +17,7 @@ Module Board
             Dim Server As New Thread(Sub()
                                          Do
                                              Using Client As TcpClient = Listener.AcceptTcpClient()
-                                                 Dim Console As New CpmConsole(Client.GetStream())
+                                                 Dim Console As New CpmConsole(Client.GetStream(), Client.GetStream())
                                                  Console.Run(False)
                                              End Using
                                          Loop
@@ -27,8 +27,10 @@ Module Board
         End If
         Do
             ' The PC end may close and open the line again; the console starts afresh each time.
-            Using Line As New FileStream(Args(0), FileMode.Open, FileAccess.ReadWrite, FileShare.ReadWrite, 1)
-                Dim Console As New CpmConsole(Line)
+            ' Reading and writing go through streams of their own: one FileStream used from two
+            ' threads writes its buffered bytes twice.
+            Using Line As New FileStream(Args(0), FileMode.Open, FileAccess.Read, FileShare.ReadWrite, 1), Output As New FileStream(Args(0), FileMode.Open, FileAccess.Write, FileShare.ReadWrite, 1)
+                Dim Console As New CpmConsole(Line, Output)
                 Console.Run(True)
             End Using
             Thread.Sleep(200)
@@ -42,13 +44,14 @@ End Module
 Public Class CpmConsole
 
     Private Const SOH As Integer = 1, EOT As Integer = 4, ACK As Integer = 6, NAK As Integer = 21, CAN As Integer = 24
-    Private ReadOnly Link As Stream
+    Private ReadOnly Link As Stream, Output As Stream
     Private ReadOnly Received As New BlockingCollection(Of Integer)
     Private Echo As Boolean = True
     Private Drive As String = "A"
 
-    Public Sub New(ByVal Link As Stream)
+    Public Sub New(ByVal Link As Stream, ByVal Output As Stream)
         Me.Link = Link
+        Me.Output = Output
         Dim Reader As New Thread(AddressOf ReadLink)
         Reader.IsBackground = True
         Reader.Start()
@@ -85,8 +88,8 @@ Public Class CpmConsole
     End Sub
 
     Private Sub Send(ByVal Data() As Byte)
-        Link.Write(Data, 0, Data.Length)
-        Link.Flush()
+        Output.Write(Data, 0, Data.Length)
+        Output.Flush()
     End Sub
 
     ''' <summary>Answers the line until it closes; on a TCP connection, as through a device
