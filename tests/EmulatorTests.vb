@@ -155,19 +155,21 @@ Public Class EmulatorTests
     End Sub
 
     <Fact>
-    Public Sub RomImageBatchFileIsCreatedAndRun()
+    Public Sub RomImageIsAssembledFromTheWrittenCpmSource()
         WriteFile("loader-m.asm", vbTab & "org 0" & vbCrLf & vbTab & "ld a,1" & vbCrLf)
         WriteFile("dbgmon.asm", vbTab & "org 0" & vbCrLf & vbTab & "ret" & vbCrLf)
-        WriteFile("cpm22-zz.asm", vbTab & "org 0" & vbCrLf & vbTab & "nop" & vbCrLf)
+        WriteFile("cpm22-raw.asm", vbTab & ".ORG 0" & vbCrLf & vbTab & ".IF CONDTSR" & vbCrLf & vbTab & ".DB 7" & vbCrLf & vbTab & ".ELSE" & vbCrLf & vbTab & ".DB 8" & vbCrLf & vbTab & ".ENDIF" & vbCrLf & vbTab & ".END" & vbCrLf)
         IO.File.WriteAllBytes(InFolder("BDRIVE.BIN"), {&HE5, &HE5})
         IO.File.Delete(InFolder("Romimage.bin"))
         Using Form = NewForm()
+            Form.CheckBox4.Checked = False
+            Click(Form.Button8)
             Click(Form.Button36)
             Assert.Equal({"tasm -t80 -b loader-m.asm loader-m.bin", "tasm -t80 -b dbgmon.asm dbgmon.bin", "tasm -t80 -b cpm22-zz.asm cpm22-zz.bin", "copy /B loader-m.bin+dbgmon.bin+cpm22-zz.bin+BDRIVE.BIN Romimage.bin", "pause"}, IO.File.ReadAllLines(InFolder("Makerom.bat")))
             Click(Form.Button9)
         End Using
         Assert.True(Pump(Function() IO.File.Exists(InFolder("Romimage.bin")) AndAlso New IO.FileInfo(InFolder("Romimage.bin")).Length = 6))
-        Assert.Equal(New Byte() {&H3E, 1, &HC9, 0, &HE5, &HE5}, IO.File.ReadAllBytes(InFolder("Romimage.bin")))
+        Assert.Equal(New Byte() {&H3E, 1, &HC9, 7, &HE5, &HE5}, IO.File.ReadAllBytes(InFolder("Romimage.bin")))
     End Sub
 
     <Fact>
@@ -187,10 +189,11 @@ Public Class EmulatorTests
 
     <Fact>
     Public Sub AssemblyCompileSendsAndRunsTheCom()
+        WriteFile("RUNME.ASM", vbTab & ".Z80" & vbCrLf & vbTab & "org 100H" & vbCrLf & "main:" & vbTab & "ld a,1" & vbCrLf & vbTab & "ret" & vbCrLf & vbTab & "end" & vbCrLf)
         Using Line As New SerialLine(True)
             Dim Form = StartAtPrompt()
-            Form.AssemblyFile = "RUNME.ASM"
-            Form.RichTextBox4.Text = vbTab & ".Z80" & vbCrLf & vbTab & "org 100H" & vbCrLf & "main:" & vbTab & "ld a,1" & vbCrLf & vbTab & "ret" & vbCrLf & vbTab & "end" & vbCrLf
+            Answer(InFolder("RUNME.ASM"))
+            Click(Form.Button30)
             Click(Form.Button32)
             Assert.Equal("No error(s) found", IO.File.ReadAllLines(InFolder("RUNME.LST")).Last())
             Assert.Equal(New Byte() {&H3E, 1, &HC9, 26}, IO.File.ReadAllBytes(Line.BoardFile("RUNME.COM")).Take(4))

@@ -89,6 +89,21 @@ Public Class TerminalTests
     End Sub
 
     <Fact>
+    Public Sub ScreenCodesTypedByTheBoardAreDrawn()
+        Dim Esc As String = Chr(27)
+        Using Line As New SerialLine(True)
+            Dim Form = StartAtPrompt()
+            IO.File.WriteAllText(Line.BoardFile("SCREEN.TXT"), Esc & "[2JTOP" & Esc & "[5;10HX" & Esc & "=%(Y" & vbCrLf & "AB" & Chr(8) & "C" & Chr(26) & "HIDDEN")
+            Type(Form, "TYPE SCREEN.TXT" & vbCr)
+            Assert.True(Pump(Function() Screen(Form).Contains("AC" & New String(" "c, 78) & vbCrLf & "A>")))
+            Assert.Equal("TOP", Row(Form, 0))
+            Assert.Equal(New String(" "c, 9) & "X", Row(Form, 4))
+            Assert.Equal(New String(" "c, 8) & "Y", Row(Form, 5))
+            Assert.DoesNotContain("HIDDEN", Screen(Form))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ColourButtonsRecolourTheTerminal()
         Using Form = NewForm()
             Form.RadioButton9.Checked = True

@@ -156,6 +156,11 @@ Public Class CpmConsole
                 Dim Names() As String = Argument.Split("="c)
                 Dim Target As String = If(Names(0).EndsWith(":"), Names(0) & Path.GetFileName(DriveFile(Names(1))), Names(0))
                 File.Copy(DriveFile(Names(1)), DriveFile(Target), True)
+            Case "TYPE"
+                ' The file's bytes as they are, screen codes and all, up to the first Ctrl-Z.
+                Dim Data() As Byte = File.ReadAllBytes(DriveFile(Argument))
+                Dim Length As Integer = Array.IndexOf(Data, CByte(26))
+                Send(Data.Take(If(Length < 0, Data.Length, Length)).ToArray())
             Case "FORMAT"
                 For Each Found As String In IO.Directory.GetFiles(DriveFolder(Drive))
                     File.Delete(Found)
