@@ -131,11 +131,12 @@ Partial Public Class frmMain
                 Temp = Microsoft.VisualBasic.Left(StatusString, Pos - 1)
                 Temp = Mid$(Temp, 3)
                 NumberValue = Val(Temp)
-                CursY = NumberValue - 1
+                ' Rows outside 1 to 41 and column 0 stop at the screen's edge.
+                CursY = Math.Min(Math.Max(NumberValue - 1, 0), 40)
                 Temp = Mid$(StatusString, Pos + 1)
                 Temp = Microsoft.VisualBasic.Left(Temp, Len(Temp) - 1)
                 NumberValue = Val(Temp)
-                CursX = NumberValue - 1
+                CursX = Math.Max(NumberValue - 1, 0)
                 RedrawDisplay()
             End If
             StatusString = ""
@@ -158,7 +159,7 @@ Partial Public Class frmMain
         End If
         If StatusString = "][M" Then 'Delete line and scroll up
             For X = 0 To 79
-                Display(X, L) = " "
+                Display(X, CursY) = " "
             Next
             L = 41
             For X = 0 To 79
@@ -174,8 +175,8 @@ Partial Public Class frmMain
             StatusString = ""
         End If
         If StatusString = "][L" Then
-            ' insert line at cursor
-            For L = 23 To CursY Step -1
+            ' insert line at cursor; rows below it move down and row 40 drops off the screen
+            For L = 39 To CursY Step -1
                 For X = 0 To 79
                     Display(X, L + 1) = Display(X, L)
                 Next
@@ -212,7 +213,7 @@ Partial Public Class frmMain
         ' put the cursor at row 5, column 8.
         If Len(StatusString) = 4 And Microsoft.VisualBasic.Left(StatusString, 2) = "]=" Then
             ' Position Cursor
-            CursY = Asc(Mid(StatusString, 3, 1)) - 32
+            CursY = Math.Min(Asc(Mid(StatusString, 3, 1)) - 32, 40)
             CursX = Asc(Mid(StatusString, 4, 1)) - 32
             'REFRESH THE DISPLAY
             RedrawDisplay()
@@ -290,8 +291,8 @@ Partial Public Class frmMain
             FileName = UCase(FileName)
             Ext = Microsoft.VisualBasic.Right(FileName, 3)
             ' Assumes a dot and a three-letter extension. "pip.com" becomes "PIP      " plus
-            ' "COM", giving "PIP      COM".
-            DataOut = Microsoft.VisualBasic.Left(FileName, Len(FileName) - 4)
+            ' "COM", giving "PIP      COM". A name under four characters leaves no stem.
+            DataOut = Microsoft.VisualBasic.Left(FileName, Math.Max(Len(FileName) - 4, 0))
             DataOut = DataOut + "         "
             DataOut = Microsoft.VisualBasic.Left(DataOut, 9)
             FileOut = FileOut + DataOut + Ext

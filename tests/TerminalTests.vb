@@ -49,6 +49,29 @@ Public Class TerminalTests
     End Sub
 
     <Fact>
+    Public Sub LinesAreDeletedAndInsertedAtTheCursorAndPositionsStayOnTheScreen()
+        Dim Esc As String = Chr(27)
+        Using Form = NewForm()
+            Form.StartScreen()
+            Feed(Form, "TOP")
+            For Line As Integer = 1 To 30
+                Feed(Form, Esc & "[" & (Line + 1) & ";1HROW" & Line)
+            Next
+            Feed(Form, Esc & "[6;1H" & Esc & "[M")
+            Assert.Equal("TOP", Row(Form, 0))
+            Assert.Equal("ROW6", Row(Form, 5))
+            Assert.Equal("ROW30", Row(Form, 29))
+            Feed(Form, Esc & "[26;1H" & Esc & "[L")
+            Assert.Equal("", Row(Form, 25))
+            Assert.Equal("ROW26", Row(Form, 26))
+            Assert.Equal("ROW30", Row(Form, 30))
+            Feed(Form, Esc & "[0;0HA" & Esc & "[60;5HB" & Esc & "=" & Chr(32 + 60) & Chr(32 + 10) & "C")
+            Assert.Equal("AOP", Row(Form, 0))
+            Assert.Equal("    B     C", Row(Form, 40))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LineFeedOnTheLastRowScrollsUp()
         Using Form = NewForm()
             Form.StartScreen()
