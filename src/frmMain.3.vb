@@ -246,8 +246,9 @@ Partial Public Class frmMain
 
         ProgressBar1.Maximum = 100
         ProgressBar1.Minimum = 0
+        Dim oFileReadStream As FileStream
         Try
-            Dim oFileReadStream As New FileStream(FName, FileMode.Open, FileAccess.Read)
+            oFileReadStream = New FileStream(FName, FileMode.Open, FileAccess.Read)
             'read binary file stream to binary reader.
             Dim oBinaryReader As New BinaryReader(oFileReadStream)
             Label3.Text = "Error Count"
@@ -290,7 +291,7 @@ Partial Public Class frmMain
                         PacketReceived = Chr(InPacket(0))
                     End If
                 End If
-                If InPacket(0) = 21 Then
+                If PacketReceived = Chr(21) Then
                     SerialPortString = "NAK"
                     Exit Do
                 End If
@@ -446,8 +447,9 @@ Partial Public Class frmMain
             End If
             Application.DoEvents()
         Catch ex As Exception
-            Label1.Text = FName + " not found"
-            If TimerRestart = TimerRestart Then
+            If oFileReadStream IsNot Nothing Then oFileReadStream.Close()
+            Label1.Text = If(TypeOf ex Is FileNotFoundException, FName + " not found", ex.Message)
+            If TimerRestart Then
                 Timer1.Enabled = True
             End If
             Application.DoEvents()
@@ -566,6 +568,8 @@ Partial Public Class frmMain
                 PacketOk = False
                 ErrorCount = ErrorCount + 1
                 ErrorMessage = "Serial port timeout"
+                ' The byte left from the last packet is not taken for EOT or SOH.
+                InPacket(0) = 0
             End Try
             ' EOT (4) ends the transfer. Every data block is written in full, so the saved file is
             ' a multiple of 128 bytes and keeps the sender's padding.
@@ -580,10 +584,17 @@ Partial Public Class frmMain
                 If SerialPortFound Then
 
 
-                    For k = 1 To 131
-                        SerialPort.Read(InPacket, 0, 1)
-                        IPacket(k) = InPacket(0)
-                    Next
+                    ' A sender that stalls inside the packet times out like a missing first byte.
+                    Try
+                        For k = 1 To 131
+                            SerialPort.Read(InPacket, 0, 1)
+                            IPacket(k) = InPacket(0)
+                        Next
+                    Catch
+                        PacketOk = False
+                        ErrorCount = ErrorCount + 1
+                        ErrorMessage = "Serial port timeout"
+                    End Try
                 End If
                 Label1.Text = "Packet " + Str(packetnumber)
 

@@ -241,9 +241,9 @@ Partial Public Class frmMain
         Dim FullFName As String
         Dim SerialBuffer As String
         FullFName = FName
+        Dim RFile As FileStream
         Try
 
-            Dim RFile As FileStream
             Dim SBinaryFile As BinaryReader
 
             RFile = New FileStream(FullFName, FileMode.Open, FileAccess.Read)
@@ -283,7 +283,7 @@ Partial Public Class frmMain
                     End If
                 End If
                 ' NAK (&H15) from the receiver starts the transfer.
-                If InPacket(0) = &H15 Then
+                If SerialBuffer = Chr(&H15) Then
                     XOReply = "NAK"
                     Exit While
                 End If
@@ -414,7 +414,8 @@ Partial Public Class frmMain
             If TimerRestart = True Then Timer1.Enabled = True
             Application.DoEvents()
         Catch ex As Exception
-            Label1.Text = FullFName & " not found"
+            If RFile IsNot Nothing Then RFile.Close()
+            Label1.Text = If(TypeOf ex Is FileNotFoundException, FullFName & " not found", ex.Message)
             If TimerRestart = True Then Timer1.Enabled = True
             Application.DoEvents()
             Sleep(1000)

@@ -363,7 +363,7 @@ Partial Public Class frmMain
                 End If
 
                 ' NAK (&H15) from the receiver starts the transfer.
-                If InPacket(0) = &H15 Then
+                If xchar = Chr(&H15) Then
                     ID = "NAK"
                     Exit Do    'Continue on to send data
                 End If
@@ -383,9 +383,11 @@ Partial Public Class frmMain
 
             Loop
             Label1.Text = ID
+            ' Without a NAK no receiver is waiting, so nothing is sent and no EOT follows.
+            If ID = "Timeout" Then LineError = 10
 
             'Send the data
-            Do
+            Do While LineError < 10
                 Sleep(1)  'no need for a byte sending delay.
 
                 ' Packet layout is SOH, packet number, 255 minus the number, 128 data bytes,
@@ -514,7 +516,7 @@ Partial Public Class frmMain
         Catch ex As Exception
             If filestream IsNot Nothing Then filestream.Close()
             Label1.Text = _
-                filePath + " not found"
+                If(TypeOf ex Is System.IO.FileNotFoundException, filePath + " not found", ex.Message)
             If TimerRestart = True Then Timer1.Enabled = True
             Application.DoEvents()
             Sleep(1000)

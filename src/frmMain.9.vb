@@ -58,7 +58,7 @@ Partial Public Class frmMain
                         kk = Chr(InPacket(0))
                     End If
                 End If
-                If InPacket(0) = &H15 Then
+                If kk = Chr(&H15) Then
                     LastMessage = "NAK"
                     Exit Do
                 End If
@@ -145,12 +145,11 @@ Partial Public Class frmMain
 
                     Label3.Text = "Error: " & Str(ErrorCount)
                     Application.DoEvents()
-                    ' Retries stop once the running total reaches 3, and the outer loop goes on to
-                    ' the next block.
+                    ' Retries stop once the running total reaches 3, and the transfer is aborted.
                     If ErrorCount >= 3 Then Exit Do
                 Loop
-                If ErrorCount >= 10 Then
-                    Label1.Text = "10 errors - aborting"
+                If ErrorCount >= 3 Then
+                    Label1.Text = "3 errors - aborting"
                     Label2.Text = "0%"
                     ' CAN (&H18) is sent and then &H3.
                     OutPacket(0) = &H18
@@ -190,7 +189,8 @@ Partial Public Class frmMain
             If TimerRestart = True Then Timer1.Enabled = True
             Application.DoEvents()
         Catch see As Exception
-            Label1.Text = ProgName & " not found"
+            If fstream IsNot Nothing Then fstream.Close()
+            Label1.Text = If(TypeOf see Is FileNotFoundException, ProgName & " not found", see.Message)
             If TimerRestart = True Then Timer1.Enabled = True
             Application.DoEvents()
             Sleep(1000)

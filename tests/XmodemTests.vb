@@ -51,7 +51,7 @@ Public Class XmodemTests
     End Sub
 
     <Fact>
-    Public Sub SendAbortsAfterTenNaksOrTwoSilences()
+    Public Sub SendsAbortAfterTenNaksTwoSilencesThreeZicogErrorsOrNoNak()
         WriteFile("NAKED.COM", "x")
         Using Line As New SerialLine(False)
             Dim Form = Started(Line)
@@ -71,22 +71,57 @@ Public Class XmodemTests
             Assert.EndsWith(Chr(CAN) & Chr(3), Tail)
             Assert.DoesNotContain(ChrW(EOT).ToString(), Tail)
 
-            Peer = Task.Run(Sub() Tail = Line.TakeText(2500))
+            Peer = Task.Run(Sub() Tail = Line.TakeText(5000))
             Form.XModemFSend(InFolder("NAKED.COM"), True)
             Peer.Wait()
             Assert.Equal("2 errors - aborting", Form.Label1.Text)
             Assert.EndsWith(Chr(CAN) & Chr(3), Tail)
+
+            Peer = Task.Run(Sub()
+                                Line.TakeText()
+                                Line.Send(NAK)
+                                For i As Integer = 1 To 3
+                                    Line.TakeBlock(132, SOH)
+                                    Line.Send(NAK)
+                                Next
+                                Tail = Line.TakeText()
+                            End Sub)
+            Form.XModemZSend(InFolder("NAKED.COM"), False)
+            Peer.Wait()
+            Assert.Equal("3 errors - aborting", Form.Label1.Text)
+            Assert.EndsWith(Chr(CAN) & Chr(3), Tail)
+
+            ' With no NAK in 50 s, no block goes to the Propeller.
+            Peer = Task.Run(Sub() Tail = Line.TakeText(8000))
+            Form.XModemPSend(InFolder("NAKED.COM"), False)
+            Peer.Wait()
+            Assert.Equal("Timeout", Form.Label1.Text)
+            Assert.Equal("ERA NAKED.COM" & vbCr & "XMODEMP R NAKED.COM" & vbCr, Tail)
         End Using
     End Sub
 
     <Fact>
-    Public Sub ReceiveNaksBadChecksumAndWrongNumberThenSavesOnEot()
+    Public Sub SendsOnAClosedPortReportTheErrorNotAMissingFile()
+        WriteFile("HERE.COM", "x")
+        Using Line As New SerialLine(False)
+            Dim Form = Started(Line)
+            Port(Form).Close()
+            For Each Send As Action In {Sub() Form.XModemSend(InFolder("HERE.COM"), False), Sub() Form.XModemFSend(InFolder("HERE.COM"), False), Sub() Form.XModemZSend(InFolder("HERE.COM"), False), Sub() Form.XModemPSend(InFolder("HERE.COM"), False)}
+                Form.Label1.Text = ""
+                Send()
+                Assert.Equal("Specified port is not open.", Form.Label1.Text)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReceiveNaksBadChecksumWrongNumberAndAStallThenSavesOnEot()
         Using Line As New SerialLine(False)
             Dim Form = Started(Line)
             Dim Replies As New List(Of Integer)
             Dim Peer = Task.Run(Sub()
                                     Line.TakeBlock(1, NAK)
-                                    For Each Sent In {Block(1, 65, 1), Block(1, 65), Block(3, 66), Block(2, 66)}
+                                    For Each Sent In {Block(1, 65, 1), Block(1, 65), Block(3, 66), Block(2, 66), Block(3, 67).Take(60).ToArray(), Block(3, 67)}
                                         Line.Send(Sent)
                                         Replies.Add(Line.Take(8000))
                                     Next
@@ -96,8 +131,8 @@ Public Class XmodemTests
                                 End Sub)
             Form.XModemReceive(InFolder("RECEIVED.TXT"), False)
             Peer.Wait()
-            Assert.Equal({CInt(NAK), ACK, NAK, ACK, NAK, ACK}, Replies)
-            Assert.Equal(New String("A"c, 128) & New String("B"c, 128), ReadFile("RECEIVED.TXT"))
+            Assert.Equal({CInt(NAK), ACK, NAK, ACK, NAK, ACK, NAK, ACK}, Replies)
+            Assert.Equal(New String("A"c, 128) & New String("B"c, 128) & New String("C"c, 128), ReadFile("RECEIVED.TXT"))
             Assert.Equal("Finished transfer", Form.Label1.Text)
         End Using
     End Sub
