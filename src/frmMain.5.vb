@@ -81,18 +81,19 @@ Partial Public Class frmMain
 
     Public Sub OpenSbasic()
         Dim filepath As String
+        Dim OldFile As String = SbasicFile, OldLabel As String = Label5.Text
 
         filepath = "c:\EVNEREX"
         OpenFileDialog1.Multiselect = False 'Allows single file to be selected
         OpenFileDialog1.InitialDirectory = filepath  'Sets loction to where folder is going to be opened.
         OpenFileDialog1.FileName = "*.BAS"
 
-        OpenFileDialog1.ShowDialog() 'opens the OpenFileDialog control
+        If OpenFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub 'opens the OpenFileDialog control
         SbasicFile = OpenFileDialog1.FileName()
         SbasicFile = IO.Path.GetFileName(SbasicFile)
         SbasicFile = UCase(SbasicFile)
         Label5.Text = SbasicFile
-        ' Load failures are ignored. By then SbasicFile and Label5 have already been changed.
+        ' A file that cannot be loaded is reported, and the program in the editor keeps its name.
         Try
             RichTextBox1.LoadFile("C:\EVNEREX\" & SbasicFile, RichTextBoxStreamType.PlainText)
             TabControl1.SelectedIndex = 1
@@ -104,7 +105,9 @@ Partial Public Class frmMain
                 ColorOn = False
             End If
         Catch ex As Exception
-
+            SbasicFile = OldFile
+            Label5.Text = OldLabel
+            MsgBox(ex.Message)
         End Try
     End Sub
     Private Sub RichTextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RichTextBox1.TextChanged
@@ -335,7 +338,7 @@ Partial Public Class frmMain
         Filepath2 = "c:\EVNEREX"
         SaveFileDialog1.InitialDirectory = Filepath2
         SaveFileDialog1.FileName = SbasicFile
-        SaveFileDialog1.ShowDialog() 'opens the SaveFileDialog control
+        If SaveFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub 'opens the SaveFileDialog control
         FilePath = SaveFileDialog1.FileName
         Try
             RichTextBox1.SaveFile(FilePath, RichTextBoxStreamType.PlainText)
@@ -343,7 +346,7 @@ Partial Public Class frmMain
             Label5.Text = SbasicFile
             RichTextBox1.Focus()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click

@@ -517,7 +517,7 @@ waitforexithandle:
         InitialPath = "c:\EVNEREX"
         SaveFileDialog1.InitialDirectory = InitialPath
         SaveFileDialog1.FileName = AssemblyFile
-        SaveFileDialog1.ShowDialog()
+        If SaveFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
         FileToSave = SaveFileDialog1.FileName
 
         Try
@@ -526,16 +526,18 @@ waitforexithandle:
             Label41.Text = AssemblyFile
             RichTextBox4.Focus()
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
     End Sub
 
     Private Sub Button30_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button30.Click
         Dim InitialPath As String
+        Dim OldFile As String = AssemblyFile, OldLabel As String = Label41.Text
         InitialPath = "c:\EVNEREX"
         OpenFileDialog1.Multiselect = False
         OpenFileDialog1.InitialDirectory = InitialPath
         OpenFileDialog1.FileName = "*.ASM"
-        OpenFileDialog1.ShowDialog()
+        If OpenFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
         AssemblyFile = OpenFileDialog1.FileName
         AssemblyFile = IO.Path.GetFileName(AssemblyFile)
         AssemblyFile = UCase(AssemblyFile)
@@ -544,6 +546,10 @@ waitforexithandle:
             RichTextBox4.LoadFile("C:\EVNEREX\" & AssemblyFile, RichTextBoxStreamType.PlainText)
             RichTextBox4.Focus()
         Catch ex As Exception
+            ' The source in the editor keeps its name.
+            AssemblyFile = OldFile
+            Label41.Text = OldLabel
+            MsgBox(ex.Message)
         End Try
     End Sub
 

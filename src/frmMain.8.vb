@@ -549,12 +549,13 @@ Partial Public Class frmMain
     End Sub
     Private Sub Button37_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button37.Click
         Dim path As String
+        Dim OldFile As String = BDSCfile, OldLabel As String = Label12.Text
 
         path = "c:\EVNEREX"
         OpenFileDialog1.Multiselect = False
         OpenFileDialog1.InitialDirectory = path
         OpenFileDialog1.FileName = "*.C"
-        OpenFileDialog1.ShowDialog()
+        If OpenFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         BDSCfile = OpenFileDialog1.FileName         'full file name
         BDSCfile = IO.Path.GetFileName(BDSCfile)   'just file name - no path
@@ -567,6 +568,10 @@ Partial Public Class frmMain
             TabControl1.SelectedIndex = 7                ' CHANGE TAB
             RichTextBox6.Focus()
         Catch ex As Exception
+            'The file in the editor keeps its name
+            BDSCfile = OldFile
+            Label12.Text = OldLabel
+            MsgBox(ex.Message)
         End Try
     End Sub
     Private Sub Button38_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button38.Click
@@ -593,7 +598,7 @@ Partial Public Class frmMain
         path = "c:\EVNEREX"
         SaveFileDialog1.InitialDirectory = path
         SaveFileDialog1.FileName = BDSCfile
-        SaveFileDialog1.ShowDialog()
+        If SaveFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
         strings = SaveFileDialog1.FileName
 
         Try
@@ -602,7 +607,7 @@ Partial Public Class frmMain
             Label12.Text = BDSCfile
             RichTextBox6.Focus()
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Sub
     Private Sub Button40_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button40.Click

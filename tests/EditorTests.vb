@@ -26,6 +26,12 @@ Public Class EditorTests
             Click(Form.Button14)
             Assert.Equal("COPY.BAS", Form.Label5.Text)
             Assert.Equal("print 1", ReadFile("COPY.BAS").TrimEnd())
+            ' Cancelled dialogs neither save nor rename.
+            Answer(Cancel, Cancel)
+            Click(Form.Button14)
+            Click(Form.Button12)
+            Assert.Equal("COPY.BAS", Form.Label5.Text)
+            Assert.False(IO.File.Exists(IO.Path.Combine(Root, "COPY.BAS")))
 
             Click(Form.Button1)
             Assert.Equal("Color On", Form.Button1.Text)
@@ -106,6 +112,11 @@ Public Class EditorTests
             Click(Form.Button33)
             Assert.Equal("KEPT.ASM", Form.Label41.Text)
             Assert.Equal(vbTab & "ret", ReadFile("KEPT.ASM").TrimEnd())
+            Answer(Cancel, Cancel)
+            Click(Form.Button33)
+            Click(Form.Button30)
+            Assert.Equal("KEPT.ASM", Form.Label41.Text)
+            Assert.False(IO.File.Exists(IO.Path.Combine(Root, "KEPT.ASM")))
         End Using
     End Sub
 
@@ -129,6 +140,11 @@ Public Class EditorTests
             Click(Form.Button39)
             Assert.Equal("THREE.C", Form.Label12.Text)
             Assert.Equal("main()" & vbLf & "{}", ReadFile("THREE.C").TrimEnd())
+            Answer(Cancel, Cancel)
+            Click(Form.Button39)
+            Click(Form.Button37)
+            Assert.Equal("THREE.C", Form.Label12.Text)
+            Assert.False(IO.File.Exists(IO.Path.Combine(Root, "THREE.C")))
         End Using
     End Sub
 

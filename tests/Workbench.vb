@@ -11,6 +11,8 @@ Public Module Workbench
     Public ReadOnly Folder As String
     ''' <summary>The repository, where the stand-ins are built.</summary>
     Public ReadOnly Repository As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", ".."))
+    ''' <summary>The answer that cancels a dialog.</summary>
+    Public Const Cancel As String = "<Cancel>"
     ''' <summary>The texts of the dialogs that were answered, newest last.</summary>
     Public ReadOnly Shown As New List(Of String)
     Private ReadOnly Answers As New Queue(Of String)
@@ -101,7 +103,7 @@ Public Module Workbench
     End Sub
 
     ''' <summary>Queues answers for the next dialogs: an InputBox gets the text, a file dialog the
-    ''' path; Nothing just accepts the dialog. A message box is accepted without taking one.</summary>
+    ''' path; Nothing just accepts the dialog, Cancel cancels it. A message box is accepted without taking one.</summary>
     Public Sub Answer(ByVal ParamArray Texts() As String)
         For Each Text As String In Texts
             Answers.Enqueue(Text)
@@ -126,8 +128,8 @@ Public Module Workbench
             End If
             Dim Text As String = If(Answers.Count > 0, Answers.Dequeue(), Nothing)
             Dim Box As Control = Controls.FirstOrDefault(Function(C) C.GetType() Is GetType(TextBox) OrElse (C.GetType() Is GetType(ComboBox) AndAlso CType(C, ComboBox).DropDownStyle <> ComboBoxStyle.DropDownList))
-            If Text IsNot Nothing AndAlso Box IsNot Nothing Then Box.Text = Text
-            Buttons.First(Function(B) {"OK", "Open", "Save", "Yes"}.Contains(B.Text.Replace("&", ""))).PerformClick()
+            If Text IsNot Nothing AndAlso Text <> Cancel AndAlso Box IsNot Nothing Then Box.Text = Text
+            Buttons.First(Function(B) If(Text = Cancel, {"Cancel"}, {"OK", "Open", "Save", "Yes"}).Contains(B.Text.Replace("&", ""))).PerformClick()
         Next
     End Sub
 
