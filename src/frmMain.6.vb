@@ -103,10 +103,10 @@ Partial Public Class frmMain
 
         ' The header is written first and then the contents of the TextBox10 file are appended.
         ' Both files are resolved against the folder in TextBox2.
-        dbgmoncmd = TextBox2.Text & "\" & TextBox6.Text
-        FileOpen(2, dbgmoncmd, OpenMode.Output)
         dbgmoncmd = TextBox2.Text & "\" & TextBox10.Text
         FileOpen(1, dbgmoncmd, OpenMode.Input)
+        dbgmoncmd = TextBox2.Text & "\" & TextBox6.Text
+        FileOpen(2, dbgmoncmd, OpenMode.Output)
 
         PrintLine(2, ";**************************************************************")
         PrintLine(2, ";*")
@@ -350,7 +350,8 @@ Partial Public Class frmMain
 
             FileClose(1)
 
-            SaveRomSettings()
+            ' Only a missing file is made anew; an unreadable one is left for the user.
+            If Not File.Exists(savel) Then SaveRomSettings()
 
         End Try
 
@@ -472,7 +473,7 @@ Partial Public Class frmMain
         OpenFileDialog1.Multiselect = True
         OpenFileDialog1.InitialDirectory = xdir
         OpenFileDialog1.FileName = "*.*"
-        OpenFileDialog1.ShowDialog()
+        If OpenFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
 
         ' The simulator script attaches this file to the SIO, so its lines arrive as console
         ' input. F: switches drive, then one R command follows per selected file.

@@ -76,6 +76,13 @@ Partial Public Class frmMain
             Dim filestream As System.IO.FileStream = New System.IO.FileStream(filename, System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim BinReader As System.IO.BinaryReader = New System.IO.BinaryReader(filestream)
             NW = BinReader.BaseStream.Length - 1  'number of bytes (numbered from zero as an array)
+            ' A file must fit in the free space and in the 16 blocks of its one directory entry.
+            If NW >= Freek Or NW >= 16384 Then
+                filestream.Close()
+                MsgBox(ItemName + " does not fit on the disk")
+                Button35.ForeColor = Color.Black
+                Exit Sub
+            End If
             DCount = 0     'number of 128 byte CPM sectors
             ' Rounds up to whole 128 byte sectors. Example: a 300 byte file has NW = 299, m = 0,
             ' 128, 256, so DCount = 3. An empty file has NW = -1, so both counts stay 0 and no
@@ -138,12 +145,12 @@ Partial Public Class frmMain
             Next j
             'First 8 characters of the name, then 3 of the extension
             j = InStr(ItemName, ".")
-            ' The name must contain a dot. InStr returns 0 without one, and Left with length -1
-            ' throws. Example: "PIP.COM" gives "PIP     COM". "MYFILE.C" gives only 9 characters,
-            ' so bytes 10-11 stay zero rather than spaces.
+            ' A name without a dot has no extension. Example: "PIP.COM" gives "PIP     COM", and
+            ' "MYFILE.C" gives "MYFILE  C  ", padded with spaces as CP/M matches names.
+            If j = 0 Then j = Len(ItemName) + 1
             DiskNM = Strings.Left(ItemName, j - 1) + "        "
             DiskNM = Strings.Left(DiskNM, 8)
-            DiskNM = DiskNM + Mid(ItemName, j + 1, 3)       'CPM File Name complete
+            DiskNM = DiskNM + Strings.Left(Mid(ItemName, j + 1, 3) + "   ", 3)       'CPM File Name complete
 
             ' Name bytes start at offset 1, so byte 0 stays zero, the CP/M user number. Bytes
             ' 12-14 also stay zero.
@@ -153,8 +160,7 @@ Partial Public Class frmMain
             ' DirArray is Byte, so a DCount above 255 sectors (over 32640 bytes) fails the
             ' conversion instead of wrapping.
             DirArray(15) = DCount       'Length in sectors
-            ' Entry bytes 16-31 hold 16 block numbers. A file over 16k has BlockCount > 16, which
-            ' runs the index past DirArray(31).
+            ' Entry bytes 16-31 hold 16 block numbers. STEP 1 refused files over 16k.
             For j = 1 To BlockCount
                 DirArray(j + 15) = SectNum
                 SectNum = SectNum + 1
@@ -170,7 +176,7 @@ Partial Public Class frmMain
         filestream2 = New System.IO.FileStream(filename, System.IO.FileMode.Create, System.IO.FileAccess.Write)
         ' Writes from offset 10240 onward, so the output file starts at the directory and leaves
         ' out the 10k of TRACKS 0 and 1.
-        filestream2.Write(xx, 10240, 22527)    'lose first 10k of array for TRACKS 0 and 1
+        filestream2.Write(xx, 10240, 22528)    'lose first 10k of array for TRACKS 0 and 1
         filestream2.Close()
         Button35.ForeColor = Color.Black
     End Sub

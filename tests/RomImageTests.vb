@@ -33,21 +33,34 @@ Public Class RomImageTests
         IO.File.WriteAllBytes(InFolder("PIP.COM"), Enumerable.Repeat(CByte(&H11), 300).ToArray())
         IO.File.WriteAllBytes(InFolder("STAT.COM"), Enumerable.Repeat(CByte(&H22), 1100).ToArray())
         IO.File.WriteAllBytes(InFolder("GONE.COM"), New Byte() {1})
+        IO.File.WriteAllBytes(InFolder("HELLO.C"), Enumerable.Repeat(CByte(&H33), 10).ToArray())
+        IO.File.WriteAllBytes(InFolder("BIG.COM"), New Byte(16384) {})
+        IO.File.WriteAllBytes(InFolder("HALF.COM"), New Byte(15999) {})
         Using Form = NewForm()
             Form.ListBox2.Items.Clear()
-            For Each Name As String In {"PIP.COM", "GONE.COM", "STAT.COM"}
+            For Each Name As String In {"PIP.COM", "GONE.COM", "STAT.COM", "HELLO.C"}
                 Answer(InFolder(Name))
                 Click(Form.Button29)
             Next
-            Assert.Equal({"PIP.COM", "GONE.COM", "STAT.COM"}, Form.ListBox2.Items.Cast(Of String))
+            Assert.Equal({"PIP.COM", "GONE.COM", "STAT.COM", "HELLO.C"}, Form.ListBox2.Items.Cast(Of String))
             Form.ListBox2.SelectedIndex = 1
             Click(Form.Button5)
-            Assert.Equal({"PIP.COM", "STAT.COM"}, Form.ListBox2.Items.Cast(Of String))
+            Assert.Equal({"PIP.COM", "STAT.COM", "HELLO.C"}, Form.ListBox2.Items.Cast(Of String))
+            ' A file over 16k, or past the free space, is refused.
+            Shown.Clear()
+            For Each Extra As String() In {({"BIG.COM"}), ({"HALF.COM", "HALF.COM"})}
+                Form.ListBox2.Items.AddRange(Extra)
+                Click(Form.Button35)
+                For Each Name As String In Extra
+                    Form.ListBox2.Items.Remove(Name)
+                Next
+            Next
+            Assert.Equal({"BIG.COM does not fit on the disk", "HALF.COM does not fit on the disk"}, Shown)
             Click(Form.Button35)
             Assert.Contains("STAT.COM  2k", Form.RichTextBox5.Text)
         End Using
         Dim Image() As Byte = IO.File.ReadAllBytes(InFolder("BDRIVE.BIN"))
-        Assert.Equal(22527, Image.Length)
+        Assert.Equal(22528, Image.Length)
         ' First entry: user 0, "PIP     COM", 3 sectors, block 1.
         Assert.Equal(0, Image(0))
         Assert.Equal("PIP     COM", Text.Encoding.ASCII.GetString(Image, 1, 11))
@@ -57,8 +70,10 @@ Public Class RomImageTests
         Assert.Equal("STAT    COM", Text.Encoding.ASCII.GetString(Image, 33, 11))
         Assert.Equal(9, Image(32 + 15))
         Assert.Equal({2, 3, 0}, {Image(48), Image(49), Image(50)})
+        ' A short extension is padded with spaces.
+        Assert.Equal("HELLO   C  ", Text.Encoding.ASCII.GetString(Image, 65, 11))
         ' Unused entries stay E5; each file's code starts on its own 1k block.
-        Assert.Equal(&HE5, Image(64))
+        Assert.Equal(&HE5, Image(96))
         Assert.Equal(&H11, Image(1024))
         Assert.Equal(&HE5, Image(1024 + 300))
         Assert.Equal(&H22, Image(2048))
