@@ -5,6 +5,17 @@ Public Class EditorTests
         Return Box.SelectionColor
     End Function
 
+    ''' <summary>A cancelled Save As and then a cancelled Open: the editor keeps its name, and
+    ''' nothing is written into the program's folder under it.</summary>
+    Private Shared Sub CancelSaveAsAndOpen(ByVal SaveAs As Button, ByVal Open As Button, ByVal Name As Label)
+        Dim Before As String = Name.Text
+        Answer(Cancel, Cancel)
+        Click(SaveAs)
+        Click(Open)
+        Assert.Equal(Before, Name.Text)
+        Assert.False(IO.File.Exists(IO.Path.Combine(Root, Before)))
+    End Sub
+
     <Fact>
     Public Sub SbasicNewSaveOpenSaveAsAndColourButton()
         Using Form = NewForm()
@@ -26,12 +37,7 @@ Public Class EditorTests
             Click(Form.Button14)
             Assert.Equal("COPY.BAS", Form.Label5.Text)
             Assert.Equal("print 1", ReadFile("COPY.BAS").TrimEnd())
-            ' Cancelled dialogs neither save nor rename.
-            Answer(Cancel, Cancel)
-            Click(Form.Button14)
-            Click(Form.Button12)
-            Assert.Equal("COPY.BAS", Form.Label5.Text)
-            Assert.False(IO.File.Exists(IO.Path.Combine(Root, "COPY.BAS")))
+            CancelSaveAsAndOpen(Form.Button14, Form.Button12, Form.Label5)
 
             Click(Form.Button1)
             Assert.Equal("Color On", Form.Button1.Text)
@@ -112,11 +118,7 @@ Public Class EditorTests
             Click(Form.Button33)
             Assert.Equal("KEPT.ASM", Form.Label41.Text)
             Assert.Equal(vbTab & "ret", ReadFile("KEPT.ASM").TrimEnd())
-            Answer(Cancel, Cancel)
-            Click(Form.Button33)
-            Click(Form.Button30)
-            Assert.Equal("KEPT.ASM", Form.Label41.Text)
-            Assert.False(IO.File.Exists(IO.Path.Combine(Root, "KEPT.ASM")))
+            CancelSaveAsAndOpen(Form.Button33, Form.Button30, Form.Label41)
         End Using
     End Sub
 
@@ -140,11 +142,7 @@ Public Class EditorTests
             Click(Form.Button39)
             Assert.Equal("THREE.C", Form.Label12.Text)
             Assert.Equal("main()" & vbLf & "{}", ReadFile("THREE.C").TrimEnd())
-            Answer(Cancel, Cancel)
-            Click(Form.Button39)
-            Click(Form.Button37)
-            Assert.Equal("THREE.C", Form.Label12.Text)
-            Assert.False(IO.File.Exists(IO.Path.Combine(Root, "THREE.C")))
+            CancelSaveAsAndOpen(Form.Button39, Form.Button37, Form.Label12)
         End Using
     End Sub
 

@@ -50,53 +50,47 @@ Public Class XmodemTests
         End Using
     End Sub
 
+    ''' <summary>A raw peer that NAKs the opening and then Count blocks; its result is what the PC
+    ''' sends after that, until a silence.</summary>
+    Private Shared Function Naks(ByVal Line As SerialLine, ByVal Count As Integer) As Task(Of String)
+        Return Task.Run(Function()
+                            Line.TakeText()
+                            Line.Send(NAK)
+                            For i As Integer = 1 To Count
+                                Line.TakeBlock(132, SOH)
+                                Line.Send(NAK)
+                            Next
+                            Return Line.TakeText()
+                        End Function)
+    End Function
+
     <Fact>
     Public Sub SendsAbortAfterTenNaksTwoSilencesThreeZicogErrorsOrNoNak()
         WriteFile("NAKED.COM", "x")
         Using Line As New SerialLine(False)
             Dim Form = Started(Line)
-            Dim Tail As String = ""
-            Dim Peer = Task.Run(Sub()
-                                    Line.TakeText()
-                                    Line.Send(NAK)
-                                    For i As Integer = 1 To 10
-                                        Line.TakeBlock(132, SOH)
-                                        Line.Send(NAK)
-                                    Next
-                                    Tail = Line.TakeText()
-                                End Sub)
+            Dim Peer = Naks(Line, 10)
             Form.XModemSend(InFolder("NAKED.COM"), False)
-            Peer.Wait()
+            Dim Tail As String = Peer.Result
             Assert.Equal("10 errors - aborting", Form.Label1.Text)
             Assert.EndsWith(Chr(CAN) & Chr(3), Tail)
             Assert.DoesNotContain(ChrW(EOT).ToString(), Tail)
 
-            Peer = Task.Run(Sub() Tail = Line.TakeText(5000))
+            Peer = Task.Run(Function() Line.TakeText(5000))
             Form.XModemFSend(InFolder("NAKED.COM"), True)
-            Peer.Wait()
             Assert.Equal("2 errors - aborting", Form.Label1.Text)
-            Assert.EndsWith(Chr(CAN) & Chr(3), Tail)
+            Assert.EndsWith(Chr(CAN) & Chr(3), Peer.Result)
 
-            Peer = Task.Run(Sub()
-                                Line.TakeText()
-                                Line.Send(NAK)
-                                For i As Integer = 1 To 3
-                                    Line.TakeBlock(132, SOH)
-                                    Line.Send(NAK)
-                                Next
-                                Tail = Line.TakeText()
-                            End Sub)
+            Peer = Naks(Line, 3)
             Form.XModemZSend(InFolder("NAKED.COM"), False)
-            Peer.Wait()
             Assert.Equal("3 errors - aborting", Form.Label1.Text)
-            Assert.EndsWith(Chr(CAN) & Chr(3), Tail)
+            Assert.EndsWith(Chr(CAN) & Chr(3), Peer.Result)
 
             ' With no NAK in 50 s, no block goes to the Propeller.
-            Peer = Task.Run(Sub() Tail = Line.TakeText(8000))
+            Peer = Task.Run(Function() Line.TakeText(8000))
             Form.XModemPSend(InFolder("NAKED.COM"), False)
-            Peer.Wait()
             Assert.Equal("Timeout", Form.Label1.Text)
-            Assert.Equal("ERA NAKED.COM" & vbCr & "XMODEMP R NAKED.COM" & vbCr, Tail)
+            Assert.Equal("ERA NAKED.COM" & vbCr & "XMODEMP R NAKED.COM" & vbCr, Peer.Result)
         End Using
     End Sub
 
