@@ -68,13 +68,15 @@ Public Class SerialLine
         Return Result.ToArray()
     End Function
 
-    ''' <summary>What the PC sent until Milliseconds of silence, as text.</summary>
-    Public Function TakeText(Optional ByVal Milliseconds As Integer = 1500) As String
+    ''' <summary>What the PC sent until Milliseconds of silence, or until the text ends with
+    ''' Ending (when given), as text.</summary>
+    Public Function TakeText(Optional ByVal Milliseconds As Integer = 1500, Optional ByVal Ending As String = Nothing) As String
         Dim Text As New Text.StringBuilder
         Do
             Dim Value As Integer = Take(Milliseconds)
             If Value < 0 Then Return Text.ToString()
             Text.Append(ChrW(Value))
+            If Ending IsNot Nothing AndAlso Text.ToString().EndsWith(Ending) Then Return Text.ToString()
         Loop
     End Function
 

@@ -76,7 +76,8 @@ Public Class XmodemTests
             Assert.EndsWith(Chr(CAN) & Chr(3), Tail)
             Assert.DoesNotContain(ChrW(EOT).ToString(), Tail)
 
-            Peer = Task.Run(Function() Line.TakeText(5000))
+            ' The NAK wait sends nothing, and on a slow machine it lasts far longer than its 2 s.
+            Peer = Task.Run(Function() Line.TakeText(30000, Chr(CAN) & Chr(3)))
             Form.XModemFSend(InFolder("NAKED.COM"), True)
             Assert.Equal("2 errors - aborting", Form.Label1.Text)
             Assert.EndsWith(Chr(CAN) & Chr(3), Peer.Result)
