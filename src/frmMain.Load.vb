@@ -1,5 +1,4 @@
 Imports System.IO.Ports
-Imports Util164
 Imports System
 
 Partial Public Class frmMain

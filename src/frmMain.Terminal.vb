@@ -65,7 +65,7 @@ Partial Public Class frmMain
                     CursX = CursX + 1
                 Next
                 ' NUMBER MAY NEED TO LOOK LIKE THIS: "{179}"
-            Case 1 To 7, 9, WM_SETREDRAW, 12, 14 To 26
+            Case 1 To 7, 9, 11, 12, 14 To 26
                 If CursX > 74 Then Scroll()
                 Temp = "^" + Chr(64 + CharNum)
                 For StringNum = 1 To Len(Temp)
