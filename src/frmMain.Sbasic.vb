@@ -15,10 +15,6 @@ Partial Public Class frmMain
     (ByVal hWnd As IntPtr, ByVal wMsg As Int32, _
      ByVal wParam As IntPtr, ByVal lParam As IntPtr) As IntPtr
 
-    Private a As Integer
-    Private c As String
-    Private d As String
-
     Friend WithEvents RichTextBox1 As System.Windows.Forms.RichTextBox
     Friend WithEvents ComboBox1 As System.Windows.Forms.ComboBox
     Friend WithEvents RichTextBox2 As System.Windows.Forms.RichTextBox
@@ -119,7 +115,7 @@ Partial Public Class frmMain
         Dim i As Integer
         Dim j As Integer
         Dim n As Integer
-        Dim d As Integer
+        Dim Caret As Integer
         Dim Str As String
         Dim Comment As Boolean
         Dim InQuotes As Boolean
@@ -208,9 +204,8 @@ Partial Public Class frmMain
         ' OpenSbasic leaves ColorOn off for files of 5000 characters or more.
         If RichTextBox1.Text.Length > 0 And ColorOn = True Then
             SendMessage(RichTextBox1.Handle, WM_SETREDRAW, New IntPtr(0), IntPtr.Zero)
-            ' This local d hides the field d. It saves the caret so that it can be restored
-            ' after the colouring selections.
-            d = RichTextBox1.SelectionStart
+            ' The caret is restored after the colouring selections.
+            Caret = RichTextBox1.SelectionStart
             RichTextBox1.Select(0, RichTextBox1.Text.Length)
             RichTextBox1.SelectionColor = Color.Black
             RichTextBox1.DeselectAll()
@@ -290,7 +285,7 @@ Partial Public Class frmMain
                     RichTextBox1.SelectionColor = Color.Red
                 End If
             Next i
-            RichTextBox1.SelectionStart = d
+            RichTextBox1.SelectionStart = Caret
             RichTextBox1.SelectionLength = 0
             ' True stored in this Integer field becomes -1.
             SbasicRedraw = True
@@ -357,11 +352,10 @@ Partial Public Class frmMain
         Else
             ColorOn = False
             Button1.Text = "Color On"
-            ' This local d also hides the field d.
-            Dim d = RichTextBox1.SelectionStart
+            Dim Caret = RichTextBox1.SelectionStart
             RichTextBox1.Select(0, RichTextBox1.Text.Length)
             RichTextBox1.SelectionColor = Color.Black
-            RichTextBox1.SelectionStart = d
+            RichTextBox1.SelectionStart = Caret
             RichTextBox1.SelectionLength = 0
         End If
 
