@@ -28,7 +28,7 @@ Partial Public Class frmMain
         'TRACKS 0 and 1 are left absolute
         'TRACK 2 onwards: first 1k block (1024 bytes = 32 directory entries) is the Directory, then the file code in 1k blocks
 
-        Dim n As Object
+        Dim n As Integer
         Dim i As Long
         Dim NW As Long
         Dim filestream2 As System.IO.FileStream

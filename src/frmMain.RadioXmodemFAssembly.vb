@@ -14,12 +14,12 @@ Partial Public Class frmMain
         Dim prc1 As New System.Diagnostics.Process()
         ' The batch file and the config file are both written into C:\EVNEREX. The process starts
         ' with that as its working directory so the relative names in them resolve.
-        FileOpen(1, ("C:\EVNEREX\OneMeg.BAT"), OpenMode.Output)
+        FileOpen(1, "C:\EVNEREX\OneMeg.BAT", OpenMode.Output)
         PrintLine(1, "altairZ80 evnerex")
         FileClose(1)
 
         'create the config file
-        FileOpen(1, ("C:\EVNEREX\evnerex"), OpenMode.Output)
+        FileOpen(1, "C:\EVNEREX\evnerex", OpenMode.Output)
         PrintLine(1, "set cpu z80")
         PrintLine(1, "set cpu noaltairrom")
         PrintLine(1, "set evnerex enabled")
@@ -100,7 +100,7 @@ Partial Public Class frmMain
         Try
             ' The file holds two lines in this order: port name, then baud rate. SaveINI must
             ' write them in the same order.
-            FileOpen(1, ("C:\EVNEREX\Settings.INI"), OpenMode.Input)
+            FileOpen(1, "C:\EVNEREX\Settings.INI", OpenMode.Input)
             MyLine = LineInput(1)
             If SerialPortFound = True Then SerialPort.PortName = MyLine  'the BaudRate and the PortName properties have to be set before opening the serial port
             MyLine = LineInput(1)
@@ -118,7 +118,7 @@ Partial Public Class frmMain
 
 
     Public Sub SaveINI()
-        FileOpen(1, ("C:\EVNEREX\Settings.INI"), OpenMode.Output)
+        FileOpen(1, "C:\EVNEREX\Settings.INI", OpenMode.Output)
         Dim MyLine As String
         ' Cancel returns an empty string, and that is written as the setting.
         MyLine = InputBox("Serial com port eg COM1 or COM4 :", , "COM1")
@@ -166,7 +166,7 @@ Partial Public Class frmMain
         Dim BasicProgram As String
         ' Drops a 4-character extension, so "TEST.BAS" is sent as "TEST". A name shorter than 4
         ' characters makes Left throw.
-        BasicProgram = Microsoft.VisualBasic.Left(SbasicFile, CInt(Len(SbasicFile) - 4))
+        BasicProgram = Microsoft.VisualBasic.Left(SbasicFile, Len(SbasicFile) - 4)
         StringToPacket(BasicProgram & ControlChars.Cr)
 
     End Sub
@@ -443,7 +443,7 @@ Partial Public Class frmMain
         SaveAssemblyFile()
         AssemblyFileNoExt = AssemblyFile
         'remove the extension from the file name
-        AssemblyFileNoExt = Microsoft.VisualBasic.Left(AssemblyFileNoExt, CInt(Len(AssemblyFileNoExt) - 4))
+        AssemblyFileNoExt = Microsoft.VisualBasic.Left(AssemblyFileNoExt, Len(AssemblyFileNoExt) - 4)
 
         If Len(AssemblyFileNoExt) > 8 Then MsgBox("Warning - filename is >8 characters long and won't work with CP/M. Suggest renaming file")
         ComFile = AssemblyFileNoExt & ".COM"
@@ -467,7 +467,7 @@ waitforexithandle:
         Catch ex As Exception
         End Try
 
-        FileOpen(1, ("C:\Evnerex\" & AssemblyFileNoExt & ".LST"), OpenMode.Input)
+        FileOpen(1, "C:\Evnerex\" & AssemblyFileNoExt & ".LST", OpenMode.Input)
         ' Only the last line of the listing is kept. It decides success.
         While EOF(1) = False
             Line = LineInput(1)
@@ -557,7 +557,7 @@ waitforexithandle:
         Dim prc1 As New System.Diagnostics.Process()
         ' The .LST file is opened through its shell file association, which Process.Start uses by
         ' default on .NET Framework.
-        prc1.StartInfo.FileName = Microsoft.VisualBasic.Left(Label41.Text, CInt(Len(Label41.Text) - 4)) & ".LST"
+        prc1.StartInfo.FileName = Microsoft.VisualBasic.Left(Label41.Text, Len(Label41.Text) - 4) & ".LST"
         prc1.StartInfo.WorkingDirectory = "C:\evnerex"
         prc1.Start()
     End Sub
@@ -603,7 +603,7 @@ waitforexithandle:
         MyCom = UCase(MyCom)
         ' The .COM is stripped because a SUB file line is a command name run without its
         ' extension.
-        If Microsoft.VisualBasic.Right(MyCom, 4) = ".COM" Then MyCom = Microsoft.VisualBasic.Left(MyCom, CInt(Len(MyCom) - 4))
+        If Microsoft.VisualBasic.Right(MyCom, 4) = ".COM" Then MyCom = Microsoft.VisualBasic.Left(MyCom, Len(MyCom) - 4)
 
         FileOpen(1, "C:\EVNEREX\MESH.SUB", OpenMode.Output)
         PrintLine(1, MyCom)

@@ -62,8 +62,6 @@ Partial Public Class frmMain
                     LastMessage = "NAK"
                     Exit Do
                 End If
-                If kk <> "" Then
-                End If
 
                 XX = XX + 1
                 Sleep(10)
@@ -168,7 +166,7 @@ Partial Public Class frmMain
                 If datac > filesize Then Exit Do
                 Label1.Text = "Sent packet: " & Str(PacketCount) & " = OK"
                 ' For a 1000-byte file after two packets: 256 / 999 × 100, shown as 25%.
-                DataPercent = (datac) / filesize
+                DataPercent = datac / filesize
                 DataPercent = DataPercent * 100
                 DataPercent = Int(DataPercent)
                 Label2.Text = Str(DataPercent) & "%"
@@ -188,9 +186,9 @@ Partial Public Class frmMain
             Sleep(200)
             If TimerRestart = True Then Timer1.Enabled = True
             Application.DoEvents()
-        Catch see As Exception
+        Catch ex As Exception
             If fstream IsNot Nothing Then fstream.Close()
-            Label1.Text = If(TypeOf see Is FileNotFoundException, ProgName & " not found", see.Message)
+            Label1.Text = If(TypeOf ex Is FileNotFoundException, ProgName & " not found", ex.Message)
             If TimerRestart = True Then Timer1.Enabled = True
             Application.DoEvents()
             Sleep(1000)
@@ -200,10 +198,8 @@ Partial Public Class frmMain
     Public Sub OutputZicog()
         'This is for outputting to the Zicog.
 
-        Dim j As Integer = 0
         For x = 0 To 131
-            OutPacket(j) = XOut(j)
-            j += 1
+            OutPacket(x) = XOut(x)
         Next
         If SerialPortFound = True Then SerialPort.Write(OutPacket, 0, 132)
     End Sub
