@@ -6,7 +6,6 @@ Partial Public Class frmMain
 
     Private Sub Button29_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button29.Click
         Dim path As String
-        Dim strings As String
         Dim filePath As String
         Dim fileName As String
 
@@ -16,8 +15,7 @@ Partial Public Class frmMain
         OpenFileDialog1.FileName = "*.*"
         OpenFileDialog1.ShowDialog()
 
-        For Each strings In OpenFileDialog1.FileNames
-            filePath = strings         'full file name
+        For Each filePath In OpenFileDialog1.FileNames    'full file name
             fileName = IO.Path.GetFileName(filePath)   'just file name - no path
             fileName = UCase(fileName)     'BDOS is uppercase FILENAME.ABC
             ListBox2.Items.Add(fileName)
@@ -35,7 +33,7 @@ Partial Public Class frmMain
         Dim BlockCount As Integer
         Dim k As Byte
         Dim Site As Long
-        Dim xx(32767) As Byte
+        Dim DiskImage(32767) As Byte
         Dim SectNum As Long
         Dim l As Long
         Dim DirArray(31) As Byte
@@ -58,7 +56,7 @@ Partial Public Class frmMain
         Dim DisplayWrite As String
         Dim m As Long
         Dim DCount As Integer
-        ' Free space for file code: 32768 - 11264 = 21504 bytes in the xx() image.
+        ' Free space for file code: 32768 - 11264 = 21504 bytes in DiskImage().
         Dim Freek As Long = 21504
 
         'What we will do is first load all the code sequentially, then write the directory
@@ -66,7 +64,7 @@ Partial Public Class frmMain
         'Fill the memory image of BDRIVE.BIN with E5 (empty CPM disk)
         For j = 0 To 32767
             ' Unwritten sectors and unused directory entries keep E5, which CP/M reads as empty.
-            xx(j) = &HE5
+            DiskImage(j) = &HE5
         Next
         'STEP 1: LOAD ALL THE FILE CODE sequentially to the disk after the directory
         For n = 0 To ListBox2.Items.Count - 1
@@ -97,7 +95,7 @@ Partial Public Class frmMain
             Next i
             For j = 0 To NW      'READ BYTES one by one from the disk and keep going until the last byte.
                 k = BinReader.ReadByte
-                xx(l) = k
+                DiskImage(l) = k
                 l = l + 1
             Next j
             filestream.Close()
@@ -167,16 +165,16 @@ Partial Public Class frmMain
             Next j
             'Load directory entry to its memory location
             For j = 0 To 31
-                xx(Site) = DirArray(j)
+                DiskImage(Site) = DirArray(j)
                 Site = Site + 1
             Next j
         Next n
-        'Have stored the whole of BDRIVE.BIN in xx() so write it to disk
+        'Have stored the whole of BDRIVE.BIN in DiskImage() so write it to disk
         filename = "C:\EVNEREX\BDRIVE.BIN"
         filestream2 = New System.IO.FileStream(filename, System.IO.FileMode.Create, System.IO.FileAccess.Write)
         ' Writes from offset 10240 onward, so the output file starts at the directory and leaves
         ' out the 10k of TRACKS 0 and 1.
-        filestream2.Write(xx, 10240, 22528)    'lose first 10k of array for TRACKS 0 and 1
+        filestream2.Write(DiskImage, 10240, 22528)    'lose first 10k of array for TRACKS 0 and 1
         filestream2.Close()
         Button35.ForeColor = Color.Black
     End Sub
@@ -187,8 +185,7 @@ Partial Public Class frmMain
         Application.DoEvents()
         Sleep(200)
 
-        Dim xx As String
-        Dim filename As String
+        Dim CopyCommand As String
         Dim filenamebin As String
         Dim batchfile As String = TextBox2.Text + "\" + TextBox8.Text
 
@@ -198,21 +195,20 @@ Partial Public Class frmMain
         'BIOS COMPILE
         filenamebin = Strings.Left(TextBox4.Text, Len(TextBox4.Text) - 4) + ".bin"
         PrintLine(1, "tasm -t80 -b " + TextBox4.Text + " " + filenamebin)
-        filename = "copy /B " + filenamebin
+        CopyCommand = "copy /B " + filenamebin
 
         'BOOTSTRAP COMPILE
         filenamebin = Strings.Left(TextBox12.Text, Len(TextBox12.Text) - 4) + ".bin"
         PrintLine(1, "tasm -t80 -b " + TextBox12.Text + " " + filenamebin)
-        filename = filename + "+" + filenamebin
+        CopyCommand = CopyCommand + "+" + filenamebin
 
         'THIRD MODULE COMPILE
         filenamebin = Strings.Left(TextBox6.Text, Len(TextBox6.Text) - 4) + ".bin"
         PrintLine(1, "tasm -t80 -b " + TextBox6.Text + " " + filenamebin)
-        filename = filename + "+" + filenamebin
+        CopyCommand = CopyCommand + "+" + filenamebin
 
         'MAKE the image with all modules + BDRIVE
-        xx = filename + "+BDRIVE.BIN " + TextBox11.Text
-        PrintLine(1, xx)
+        PrintLine(1, CopyCommand + "+BDRIVE.BIN " + TextBox11.Text)
         PrintLine(1, "pause")
         FileClose(1)
         Button36.ForeColor = Color.Black
@@ -292,7 +288,7 @@ Partial Public Class frmMain
         'Download binary files to the Propeller using a modification of the
         'XModem protocol called PXModem.
 
-        Dim strings As String
+        Dim FileName As String
         Dim path As String
 
         path = "c:\EVNEREX"
@@ -301,8 +297,8 @@ Partial Public Class frmMain
         OpenFileDialog1.FileName = "*.*"
         OpenFileDialog1.ShowDialog()
 
-        For Each strings In OpenFileDialog1.FileNames
-            XModemPSend(strings, True)        'selected file name with path
+        For Each FileName In OpenFileDialog1.FileNames
+            XModemPSend(FileName, True)        'selected file name with path
         Next
     End Sub
     Public Sub XModemPSend(ByRef FName As String, ByVal TimerRestart As Boolean)
@@ -317,13 +313,13 @@ Partial Public Class frmMain
         Dim XNW As Long       'Number of bytes to send
         Dim XByte As Byte
         Dim ChkSum As Long
-        Dim XctNm As Integer
+        Dim NakWait As Integer
         Dim fileName As String
         Dim LineError As Byte
         Dim ID As String
         Dim filePath As String
         Dim BytesThere As Integer   'Number of bytes there
-        Dim Taddress As Integer
+        Dim AckWait As Integer
         Dim Queue As String
         Dim PacketCheck As Byte
         Dim CountAK As Integer = 1
@@ -374,13 +370,13 @@ Partial Public Class frmMain
                     Exit Do    'Continue on to send data
                 End If
 
-                XctNm = XctNm + 1
+                NakWait = NakWait + 1
                 Sleep(10)
-                Label1.Text = "Waiting for NAK to start" + Str(XctNm * 10) + "ms"
+                Label1.Text = "Waiting for NAK to start" + Str(NakWait * 10) + "ms"
                 Application.DoEvents()
 
                 ' 5000 passes of Sleep(10) is about 50 seconds before giving up.
-                If XctNm > 5000 Then
+                If NakWait > 5000 Then
                     ID = "Timeout"
                     Exit Do      'No data
                 End If
@@ -433,7 +429,7 @@ Partial Public Class frmMain
 
                 'Wait for Byte
                 Do
-                    Taddress = 0      'TIMER FOR CHARACTER
+                    AckWait = 0      'TIMER FOR CHARACTER
 
                     Do
                         Sleep(10)
@@ -444,12 +440,12 @@ Partial Public Class frmMain
                             End If
                             Exit Do
                         Else
-                            Taddress = Taddress + 1
+                            AckWait = AckWait + 1
                         End If
 
                         ' About 50 seconds with no reply. The reply is set to 0 so it counts like
                         ' a NAK below.
-                        If Taddress > 5000 Then
+                        If AckWait > 5000 Then
                             InPacket(0) = 0
                             Exit Do
                         End If
@@ -598,18 +594,18 @@ Partial Public Class frmMain
     End Sub
     Private Sub Button39_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button39.Click
         'Save the BDS C file with Save As
-        Dim strings As String
+        Dim FileToSave As String
         Dim path As String
 
         path = "c:\EVNEREX"
         SaveFileDialog1.InitialDirectory = path
         SaveFileDialog1.FileName = BDSCfile
         If SaveFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
-        strings = SaveFileDialog1.FileName
+        FileToSave = SaveFileDialog1.FileName
 
         Try
-            RichTextBox6.SaveFile(strings, RichTextBoxStreamType.PlainText)
-            BDSCfile = IO.Path.GetFileName(strings)   'just file name - no path
+            RichTextBox6.SaveFile(FileToSave, RichTextBoxStreamType.PlainText)
+            BDSCfile = IO.Path.GetFileName(FileToSave)   'just file name - no path
             Label12.Text = BDSCfile
             RichTextBox6.Focus()
         Catch ex As Exception
@@ -737,7 +733,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub PCToZicogToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PCToZicogToolStripMenuItem.Click
-        Dim strings As String
+        Dim FileName As String
 
         Dim path As String
         path = "c:\EVNEREX"
@@ -746,9 +742,9 @@ Partial Public Class frmMain
         OpenFileDialog1.FileName = "*.*"
         ' 1 is DialogResult.OK, so nothing is sent when the dialog is cancelled.
         If OpenFileDialog1.ShowDialog() = 1 Then
-            For Each strings In OpenFileDialog1.FileNames
+            For Each FileName In OpenFileDialog1.FileNames
                 'Take full filename with path for Xmodem
-                XModemZSend(strings, True)
+                XModemZSend(FileName, True)
             Next
         End If
     End Sub

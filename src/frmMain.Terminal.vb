@@ -443,12 +443,12 @@ Partial Public Class frmMain
     Private Sub TextBox3_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles TextBox3.KeyPress
         'this removes the need for the need for the keyreleased event and a select textbox area as this return gets trapped within the textbox display.
         'Adds an extra line. 
-        Dim chr10 As String
-        chr10 = e.KeyChar.ToString
+        Dim KeyText As String
+        KeyText = e.KeyChar.ToString
         ' OutPacket must hold at least one byte, since only element 0 is sent.
-        OutPacket(0) = Asc(chr10)
+        OutPacket(0) = Asc(KeyText)
         If TypematicSlow = True Then
-            StoreKeyPress(chr10)
+            StoreKeyPress(KeyText)
         ElseIf SerialPortFound = True Then
             SerialPort.Write(OutPacket, 0, 1)
         End If

@@ -13,11 +13,11 @@ Partial Public Class frmMain
     ''' path must keep that pairing.
     ''' </summary>
     Public Sub XModemZSend(ByRef FName As String, ByVal TimerRestart As Boolean)
-        Dim ProgName, CpmName, LastMessage, kk, ReadSTR As String
+        Dim ProgName, CpmName, LastMessage, Received, ReadSTR As String
         Dim fin As BinaryReader
         Dim fstream As FileStream
         Dim filesize, datac, Chksum As Long
-        Dim dataIn, PacketCount, XX, Throttle As Integer
+        Dim dataIn, PacketCount, NakWait, AckWait As Integer
         ' Never reset, so it counts errors over the whole file, not per packet.
         Dim ErrorCount As Byte
         Dim bytes As Byte
@@ -51,24 +51,24 @@ Partial Public Class frmMain
             If TimerRestart = True Then Timer1.Enabled = False
 
             Do
-                kk = ""
+                Received = ""
                 If SerialPortFound = True Then
                     If SerialPort.BytesToRead > 0 Then
                         SerialPort.Read(InPacket, 0, 1)
-                        kk = Chr(InPacket(0))
+                        Received = Chr(InPacket(0))
                     End If
                 End If
-                If kk = Chr(&H15) Then
+                If Received = Chr(&H15) Then
                     LastMessage = "NAK"
                     Exit Do
                 End If
 
-                XX = XX + 1
+                NakWait = NakWait + 1
                 Sleep(10)
-                Label1.Text = "Waiting for NAK to start" & Str(XX * 10) & "ms"
+                Label1.Text = "Waiting for NAK to start" & Str(NakWait * 10) & "ms"
                 Application.DoEvents()
                 ' With 10 ms per pass, this gives up after about 2 seconds.
-                If XX > 200 Then
+                If NakWait > 200 Then
                     LastMessage = "Timeout"
                     Exit Do
                 End If
@@ -112,7 +112,7 @@ Partial Public Class frmMain
                 ' Waits up to 300 × 10 ms, about 3 seconds, for one reply byte. No reply is stored
                 ' as 0 and handled like a NAK. Only ACK (6) accepts the packet.
                 Do
-                    Throttle = 0
+                    AckWait = 0
                     Do
                         Sleep(10)
                         If SerialPortFound = True Then
@@ -122,8 +122,8 @@ Partial Public Class frmMain
                             If SerialPortFound = True Then SerialPort.Read(InPacket, 0, 1)
                             Exit Do
                         End If
-                        Throttle = Throttle + 1
-                        If Throttle > 300 Then
+                        AckWait = AckWait + 1
+                        If AckWait > 300 Then
                             InPacket(0) = 0
                             Exit Do
                         End If
