@@ -740,8 +740,8 @@ Partial Public Class frmMain
         OpenFileDialog1.Multiselect = True
         OpenFileDialog1.InitialDirectory = path
         OpenFileDialog1.FileName = "*.*"
-        ' 1 is DialogResult.OK, so nothing is sent when the dialog is cancelled.
-        If OpenFileDialog1.ShowDialog() = 1 Then
+        ' Nothing is sent when the dialog is cancelled.
+        If OpenFileDialog1.ShowDialog() = DialogResult.OK Then
             For Each FileName In OpenFileDialog1.FileNames
                 'Take full filename with path for Xmodem
                 XModemZSend(FileName, True)

@@ -219,8 +219,8 @@ Partial Public Class frmMain
         OpenFileDialog1.InitialDirectory = InitialDir
         OpenFileDialog1.FileName = "*.*"
         Resp = OpenFileDialog1.ShowDialog
-        ' A result of 1 is DialogResult.OK. Each selected file is sent in turn.
-        If Resp = 1 Then
+        ' Each selected file is sent in turn.
+        If Resp = DialogResult.OK Then
             For Each FName In OpenFileDialog1.FileNames
                 XModemFSend(FName, True)
             Next
@@ -497,7 +497,7 @@ Partial Public Class frmMain
         SaveFileDialog1.InitialDirectory = InitialDir
         SaveFileDialog1.FileName = "*.*"
         Resp = SaveFileDialog1.ShowDialog
-        If Resp = 1 Then
+        If Resp = DialogResult.OK Then
 
             Filenamepath = SaveFileDialog1.FileName
             XModemReceive(Filenamepath, True)
