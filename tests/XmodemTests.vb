@@ -81,6 +81,8 @@ Public Class XmodemTests
             Form.XModemFSend(InFolder("NAKED.COM"), True)
             Assert.Equal("2 errors - aborting", Form.Label1.Text)
             Assert.EndsWith(Chr(CAN) & Chr(3), Peer.Result)
+            ' That send restarted the timer, whose tick would take the peer's NAKs.
+            Form.Timer1.Enabled = False
 
             Peer = Naks(Line, 3)
             Form.XModemZSend(InFolder("NAKED.COM"), False)
